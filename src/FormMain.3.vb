@@ -602,9 +602,28 @@ Partial Public Class FormMain
         boolSortPressed = False
     End Sub
 
-    Friend Function CanonicalRelPath(raw As String) As String
+    Friend Shared Function CanonicalRelPath(raw As String) As String
         ' Final-save canonicalisation – keeps all older files compatible
         Return raw.Replace("/"c, "\"c).Trim().ToLowerInvariant()
+    End Function
+
+    ''' <summary>
+    ''' Reads back what CreateExceptionXml wrote: extensions as they are, files as "file:" and
+    ''' folders as "folder:" keys. Nothing gives an empty list.
+    ''' </summary>
+    Friend Shared Function ParseExceptionNode(node As XElement) As List(Of String)
+        Dim exceptions As New List(Of String)
+        If node Is Nothing Then Return exceptions
+        For Each ext As XElement In node.Elements("files").Elements("extension")
+            exceptions.Add(ext.Value.Trim().ToLowerInvariant())
+        Next
+        For Each fileNode As XElement In node.Elements("files").Elements("file")
+            exceptions.Add("file:" & CanonicalRelPath(fileNode.Value))
+        Next
+        For Each folderNode As XElement In node.Elements("folders").Elements("folder")
+            exceptions.Add("folder:" & CanonicalRelPath(folderNode.Value))
+        Next
+        Return exceptions
     End Function
 
     Private Sub UpdateExtensionsAndPathBasedOnProjectType()
