@@ -31,7 +31,7 @@ Partial Public Class FormMain
 
         ' All triggers share one Action, so resizing the form or prompt box and moving the
         ' splitter all run the same geometry update.
-        Dim invokeUpdateRectangle As Action = Sub() UpdateRectangleGeometry()
+        Dim invokeUpdateRectangle As Action = Sub() UpdateRectanglePanel()
 
         AddHandler Me.Resize, Sub() invokeUpdateRectangle()
         AddHandler txtPrompt.Resize, Sub() invokeUpdateRectangle()
@@ -118,6 +118,15 @@ Partial Public Class FormMain
         sortTimer.Interval = 1000  ' Set the timer interval for 1 second
         lblSortOrder.Text = "" ' Do not show sort information for the archive
 
+
+        ' The shipped data files go into the settings folder where missing, and the licence
+        ' folder is made before the trial is read or written.
+        Directory.CreateDirectory(GetPath(PathType.License))
+        Directory.CreateDirectory(GetPath(PathType.Settings))
+        For Each dataFile As String In Directory.GetFiles(Path.Combine(Application.StartupPath, "Data"))
+            Dim target As String = Path.Combine(GetPath(PathType.Settings), Path.GetFileName(dataFile))
+            If Not File.Exists(target) Then File.Copy(dataFile, target)
+        Next
 
         ' ----> FIRST RUN LOGIC <----
         ' Check if the application is being run for the first time
@@ -214,7 +223,7 @@ Partial Public Class FormMain
 
         UpdateHotkeyRegistration()
 
-        ApplyShadow()
+        ApplyShadow(Me)
         SetStatusMessage("Status Messages. Ready.")
 
         TreeViewMessage(True, "Your project's files will appear here. To begin, you can:" & vbNewLine & vbNewLine &

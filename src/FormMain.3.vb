@@ -699,4 +699,99 @@ Partial Public Class FormMain
         End If
     End Sub
 
+    Private Sub ResetSuggestionsIdleTimer()
+        If suggestionsIdleTimer Is Nothing Then
+            suggestionsIdleTimer = New Timer() With {.Interval = SUGGESTIONS_IDLE_MS}
+            AddHandler suggestionsIdleTimer.Tick, Sub() HideListBox()
+        End If
+        suggestionsIdleTimer.Stop()
+        suggestionsIdleTimer.Start()
+    End Sub
+
+    Private Sub StopSuggestionsIdleTimer()
+        suggestionsIdleTimer?.Stop()
+    End Sub
+
+    Private Sub Suggestions_KeepAlive(sender As Object, e As EventArgs)
+        If lstSuggestions.Visible Then ResetSuggestionsIdleTimer()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the pre-prompt under the project's entry in ProjectSettings.pfpx. Errors are
+    ''' swallowed, since this runs while the form closes.
+    ''' </summary>
+    Friend Sub SaveProjectSpecificPrompt(projectName As String)
+        Try
+            Dim xmlFilePath As String = Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx")
+            If Not File.Exists(xmlFilePath) Then Return
+            Dim doc As XDocument = XDocument.Load(xmlFilePath)
+            Dim projectNode = doc.Elements("ProjectSettings").Elements("ProjectType").
+                FirstOrDefault(Function(p) CStr(p.Attribute("name")) = projectName)
+            If projectNode Is Nothing Then Return
+            projectNode.Elements("ProjectPrompt").Remove()
+            projectNode.Add(New XElement("ProjectPrompt", txtPrompt.Text))
+            doc.Save(xmlFilePath)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Function LoadProjectSpecificPrompt(projectName As String) As String
+        Try
+            Dim xmlFilePath As String = Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx")
+            If Not File.Exists(xmlFilePath) Then Return String.Empty
+            Dim projectNode = XDocument.Load(xmlFilePath).Elements("ProjectSettings").Elements("ProjectType").
+                FirstOrDefault(Function(p) CStr(p.Attribute("name")) = projectName)
+            If projectNode IsNot Nothing Then Return If(projectNode.Element("ProjectPrompt")?.Value, String.Empty)
+        Catch ex As Exception
+        End Try
+        Return String.Empty
+    End Function
+
+    ''' <summary>
+    ''' Lists the projects whose ShortSequence is above 0, in that order, at the end of the
+    ''' Projects menu. Items added by an earlier call are removed first.
+    ''' </summary>
+    Private Sub LoadProjectShortcutsMenu()
+        For Each oldItem In ProjectsToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().
+            Where(Function(i) TypeOf i.Tag Is ProjectShortcutMenuItemInfo).ToList()
+            ProjectsToolStripMenuItem.DropDownItems.Remove(oldItem)
+        Next
+
+        Dim xmlFilePath As String = Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx")
+        Dim shortcuts As New List(Of ProjectShortcutMenuItemInfo)
+        For Each projectNode In XDocument.Load(xmlFilePath).Elements("ProjectSettings").Elements("ProjectType")
+            Dim sequence As Integer = 0
+            Integer.TryParse(projectNode.Element("ShortSequence")?.Value, sequence)
+            If sequence > 0 Then shortcuts.Add(New ProjectShortcutMenuItemInfo With {.Name = projectNode.Attribute("name").Value, .Sequence = sequence})
+        Next
+        If shortcuts.Count = 0 Then Return
+
+        ProjectsToolStripMenuItem.DropDownItems.Add(New ToolStripSeparator() With {.Tag = New ProjectShortcutMenuItemInfo()})
+        For Each shortcut In shortcuts.OrderBy(Function(s) s.Sequence)
+            Dim menuItem As New ToolStripMenuItem(shortcut.Name) With {.Tag = shortcut}
+            AddHandler menuItem.Click, Sub(sender, e)
+                                           Dim projectName As String = DirectCast(DirectCast(sender, ToolStripMenuItem).Tag, ProjectShortcutMenuItemInfo).Name
+                                           Dim index As Integer = cmbProjectType.Items.IndexOf(projectName)
+                                           If index < 0 Then Return
+                                           cmbProjectType.SelectedIndex = index
+                                           btnSelectProject.PerformClick()
+                                       End Sub
+            ProjectsToolStripMenuItem.DropDownItems.Add(menuItem)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the prompt shortcut items of the Prompts menu after the shortcuts were edited.
+    ''' </summary>
+    Private Sub OnShortcutsUpdated()
+        For Each oldItem In PromptsToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().
+            Where(Function(i) i.Text.StartsWith("Prompt Shortcut ")).ToList()
+            PromptsToolStripMenuItem.DropDownItems.Remove(oldItem)
+        Next
+        Dim items = PromptsToolStripMenuItem.DropDownItems
+        If items.Count > 0 AndAlso TypeOf items(items.Count - 1) Is ToolStripSeparator Then items.RemoveAt(items.Count - 1)
+        promptShortcutsDict.Clear()
+        LoadPromptShortcuts(Path.Combine(GetPath(PathType.Settings), "PromptShortcuts.pfpx"))
+    End Sub
+
 End Class

@@ -66,34 +66,7 @@ Partial Public Class FormMain
 
         If My.Settings.IncludeProjectTree Then
 
-            SBbulkText.AppendLine("Project Tree:")
-            SBbulkText.AppendLine("-----------------------------------")
-
-            Dim selectedFileNodes As New List(Of TreeNode)()
-
-            ' Traverse the tree to collect only selected file nodes
-            If My.Settings.IncludeSelectedFilesOnly Then
-
-                For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)
-                    If node.Checked AndAlso TypeOf node.Tag Is FileInfo Then
-                        selectedFileNodes.Add(node)
-
-                    End If
-                Next
-
-                'Include ProjectTree, only the selected files & their folders.
-                _promptGenerator.BuildSelectedFilesTree(SBbulkText, TreeView1.Nodes, selectedFileNodes)
-
-            Else
-
-                'Include ProjectTree file & folders all
-                For Each node As TreeNode In TreeView1.Nodes
-                    _promptGenerator.AppendNodeToProjectTree(SBbulkText, node, 0)
-                Next
-
-            End If
-
-            SBbulkText.AppendLine()
+            AppendProjectTree(SBbulkText)
 
         End If
 
@@ -106,7 +79,7 @@ Partial Public Class FormMain
             If node.Checked AndAlso TypeOf node.Tag Is FileInfo Then
 
                 Dim fileItem As FileInfo = DirectCast(node.Tag, FileInfo)
-                Dim fileContent As String = ReadFileContent(fileItem.FullName)
+                Dim fileContent As String = _promptGenerator.ReadFileContent(fileItem.FullName)
 
                 ' Skipped files add nothing to the character total and get no header.
                 If My.Settings.DontIncludeEmptyFiles AndAlso String.IsNullOrWhiteSpace(fileContent) Then
@@ -338,7 +311,7 @@ Partial Public Class FormMain
     Friend Function CountWords(ByVal IsFilePath As Boolean, rawTextorfilePath As String) As Integer
         Dim content As String
         If IsFilePath Then
-            content = ReadFileContent(rawTextorfilePath)
+            content = _promptGenerator.ReadFileContent(rawTextorfilePath)
         Else
             content = rawTextorfilePath
         End If
@@ -725,7 +698,7 @@ Partial Public Class FormMain
 
             ' The shadow is only reapplied in the normal window state.
             If Me.WindowState = FormWindowState.Normal Then
-                ApplyShadow()
+                ApplyShadow(Me)
             End If
 
         End If
@@ -786,5 +759,137 @@ Partial Public Class FormMain
     Private Function CombinePaths(ByVal basePath As String, ByVal appendPath As String) As String
         Return System.IO.Path.Combine(basePath, appendPath)
     End Function
+
+    ''' <summary>
+    ''' Writes the "Project Tree:" section that Create Prompt and Copy Tree Structure share.
+    ''' </summary>
+    Private Sub AppendProjectTree(sb As StringBuilder)
+        sb.AppendLine("Project Tree:")
+        sb.AppendLine("-----------------------------------")
+
+        Dim selectedFileNodes As New List(Of TreeNode)()
+
+        ' Traverse the tree to collect only selected file nodes
+        If My.Settings.IncludeSelectedFilesOnly Then
+
+            For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)
+                If node.Checked AndAlso TypeOf node.Tag Is FileInfo Then
+                    selectedFileNodes.Add(node)
+
+                End If
+            Next
+
+            'Include ProjectTree, only the selected files & their folders.
+            _promptGenerator.BuildSelectedFilesTree(sb, TreeView1.Nodes, selectedFileNodes)
+
+        Else
+
+            'Include ProjectTree file & folders all
+            For Each node As TreeNode In TreeView1.Nodes
+                _promptGenerator.AppendNodeToProjectTree(sb, node, 0)
+            Next
+
+        End If
+
+        sb.AppendLine()
+    End Sub
+
+    Private Sub CopyTreeStructureToPrompt()
+        If TreeView1.Nodes.Count = 0 OrElse Not TypeOf TreeView1.Nodes(0).Tag Is DirectoryInfo Then
+            CustomMessageBox.ShowMessage("There is no project tree to copy. Load a project first.", "Copy Tree Structure", True, 3000, CustomMessageBox.MessageType.Warning)
+            Return
+        End If
+        Dim sb As New StringBuilder()
+        AppendProjectTree(sb)
+        InsertTextAtCursor(txtPrompt, sb.ToString())
+    End Sub
+
+    ''' <summary>
+    ''' Quick Save: stores the pre-prompt under a new, unique title for the selected project (or
+    ''' Universal) in PromptsList.pfpx, as Manage Saved Pre-prompts does.
+    ''' </summary>
+    Private Sub SavePrePrompt(text As String)
+        If String.IsNullOrWhiteSpace(text) Then
+            CustomMessageBox.ShowMessage("There is no pre-prompt to save.", "Quick Save", True, 3000, CustomMessageBox.MessageType.Warning)
+            Return
+        End If
+        Dim inputBox As New CustomInputBox("Title for this pre-prompt:")
+        If inputBox.ShowDialog() <> DialogResult.OK OrElse String.IsNullOrWhiteSpace(inputBox.InputValue) Then Return
+        Dim title As String = inputBox.InputValue.Trim()
+
+        Dim promptsListPath As String = Path.Combine(Utils.GetPath(Utils.PathType.Settings), "PromptsList.pfpx")
+        Dim promptsDoc As XDocument = If(File.Exists(promptsListPath), XDocument.Load(promptsListPath), New XDocument(New XElement("Prompts", New XElement("Pre-prompts"))))
+        If promptsDoc.<Prompts>.<Pre-prompts>.<Prompt>.Any(Function(p) p.<Title>.Value = title) Then
+            CustomMessageBox.ShowMessage($"A pre-prompt with the title '{title}' already exists.", "Error", True, 5000, CustomMessageBox.MessageType.ErrorMessage)
+            Return
+        End If
+        Dim projectType As String = If(cmbProjectType.SelectedItem?.ToString(), "Universal")
+        promptsDoc.<Prompts>.<Pre-prompts>.First.Add(New XElement("Prompt",
+            New XAttribute("ProjectType", projectType),
+            New XElement("Title", title),
+            New XElement("Description", text)))
+        promptsDoc.Save(promptsListPath)
+        CustomMessageBox.ShowMessage("Pre-prompt saved successfully.", "Success", True, 2000, CustomMessageBox.MessageType.Success)
+    End Sub
+
+    ''' <summary>
+    ''' Shows a status message and, after durationMs, puts the earlier text back unless another
+    ''' message has replaced it meanwhile.
+    ''' </summary>
+    Friend Sub ShowTempStatus(message As String, durationMs As Integer)
+        Dim previousText As String = lblStatus.Text
+        Utils.SetStatusMessage(message)
+        statusMsgTimer?.Dispose()
+        statusMsgTimer = New Timer() With {.Interval = durationMs}
+        AddHandler statusMsgTimer.Tick, Sub(sender, e)
+                                            DirectCast(sender, Timer).Stop()
+                                            If lblStatus.Text = message Then Utils.SetStatusMessage(previousText)
+                                        End Sub
+        statusMsgTimer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' A file counts as binary (non-text) when its first 8 KB hold a NUL byte. Files that cannot
+    ''' be read count as text. Safe to call from a worker thread.
+    ''' </summary>
+    Friend Function IsBinaryFile(filePath As String) As Boolean
+        Try
+            Using stream As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                Dim buffer(8191) As Byte
+                Dim bytesRead As Integer = stream.Read(buffer, 0, buffer.Length)
+                Return Array.IndexOf(buffer, CByte(0), 0, bytesRead) >= 0
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The prompt box fills Panel1 down to the button row, which keeps its gap below it.
+    ''' </summary>
+    Private Sub AdjustSplitContainer2Panel1Layout()
+        Dim panel As SplitterPanel = SplitContainer2.Panel1
+        txtPrompt.Width = panel.ClientSize.Width - 2 * txtPrompt.Left
+        txtPrompt.Height = Math.Max(MIN_TXTPROMPT_HEIGHT, panel.ClientSize.Height - txtPrompt.Top - TXTPROMPT_BOTTOM_MARGIN_TO_BUTTONS - MIN_BUTTON_ROW_VISIBLE_AREA)
+        btnClearAll.Top = txtPrompt.Bottom + TXTPROMPT_BOTTOM_MARGIN_TO_BUTTONS
+        btnGeneratePrompt.Top = btnClearAll.Top
+        UpdateRectanglePanel()
+    End Sub
+
+    ''' <summary>
+    ''' Called by Preferences after the icon style changed: new icons, then every loaded node again.
+    ''' </summary>
+    Friend Sub RefreshTreeViewIcons()
+        iconManager.RefreshAllIcons()
+        TreeView1.ImageList = If(My.Settings.UseFileIcons, FileTypeIcons, Nothing)
+        For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)
+            If TypeOf node.Tag Is FileInfo Then
+                node.ImageIndex = iconManager.GetIconIndexForFile(DirectCast(node.Tag, FileInfo).FullName)
+            Else
+                node.ImageIndex = 0
+            End If
+            node.SelectedImageIndex = node.ImageIndex
+        Next
+    End Sub
 
 End Class

@@ -191,7 +191,7 @@ Partial Public Class FormMain
                         ' A file that cannot be read counts as a non-match instead of stopping the
                         ' search.
                         Try
-                            Dim fileContent = ReadFileContent(fileInfo.FullName)
+                            Dim fileContent = _promptGenerator.ReadFileContent(fileInfo.FullName)
 
                             Dim contentPattern As String = searchPattern
                             If Not criteria.UseRegex Then

@@ -195,7 +195,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Function CreateExceptionXml(ByVal rootName As String, ByVal exceptions As List(Of String)) As XElement
+    Friend Shared Function CreateExceptionXml(ByVal rootName As String, ByVal exceptions As List(Of String)) As XElement
         Dim exceptionElem As XElement = New XElement(rootName, New XElement("files"), New XElement("folders"))
         Dim filesElem As XElement = exceptionElem.Element("files")
         Dim foldersElem As XElement = exceptionElem.Element("folders")

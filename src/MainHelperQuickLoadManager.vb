@@ -43,7 +43,7 @@ Public Class MainHelperQuickLoadManager
         ' does not stop the file listing. Exceptions other than UnauthorizedAccessException still
         ' propagate.
         Try
-            For Each dir In rootDirInfo.GetDirectories()
+            For Each dir As DirectoryInfo In rootDirInfo.GetDirectories()
                 If progress IsNot Nothing Then
                     progress.Report(dir.FullName) ' Report the directory being processed
                 End If

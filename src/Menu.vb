@@ -320,3 +320,28 @@ Public Class FlatRichTextBox
     End Sub
 
 End Class
+
+''' <summary>
+''' Paints the strip and its items' backgrounds in one plain colour.
+''' </summary>
+Friend Class SolidColorMenuRenderer
+    Inherits ToolStripProfessionalRenderer
+
+    Private ReadOnly _backColour As Color
+
+    Public Sub New(backColour As Color)
+        _backColour = backColour
+    End Sub
+
+    Protected Overrides Sub OnRenderToolStripBackground(e As ToolStripRenderEventArgs)
+        Using brush As New SolidBrush(_backColour)
+            e.Graphics.FillRectangle(brush, e.AffectedBounds)
+        End Using
+    End Sub
+
+    Protected Overrides Sub OnRenderMenuItemBackground(e As ToolStripItemRenderEventArgs)
+        Using brush As New SolidBrush(_backColour)
+            e.Graphics.FillRectangle(brush, New Rectangle(Point.Empty, e.Item.Size))
+        End Using
+    End Sub
+End Class
