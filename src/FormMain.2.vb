@@ -101,6 +101,8 @@ Partial Public Class FormMain
 
         LoadCustomFont()
 
+        ConfigureCustomTitleBar(Me, pnlTitleBar, lblTitle, closeButton, maximizeButton, minimizeButton, picAppIcon)
+
         ' 1. Set AppIcon in the top bar
         If Me.Icon IsNot Nothing Then
             Dim toolbarIcon As Bitmap = My.Resources.PromptFusion_Icon

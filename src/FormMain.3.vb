@@ -92,6 +92,7 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub txtPrompt_KeyDown(sender As Object, e As KeyEventArgs) Handles txtPrompt.KeyDown
+        wasBackspacePressed = (e.KeyCode = Keys.Back)
         If lstSuggestions.Visible Then
             ' Navigation and selection handling
             Select Case e.KeyCode
@@ -555,7 +556,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub cmbProjectType_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cmbProjectType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbProjectType.SelectedIndexChanged
         ' Save the last prompt and last selected projects (snapshot) before changing to new
         If My.Settings.RememberPromptSpecificToProject AndAlso lastProjectNameForPrompt IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(txtPrompt.Text) Then
             SaveProjectSpecificPrompt(lastProjectNameForPrompt)

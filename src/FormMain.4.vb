@@ -6,7 +6,7 @@ Partial Public Class FormMain
     Inherits Form
 
 #Region " Prompt Generator "
-    Private Sub GeneratePrompt(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub GeneratePrompt(ByVal sender As Object, ByVal e As EventArgs) Handles btnGeneratePrompt.Click
         Dim anyItemSelected As Boolean = _promptGenerator.AnyItemsSelected(TreeView1.Nodes)
         Dim promptEmpty As Boolean = String.IsNullOrWhiteSpace(txtPrompt.Text)
 
@@ -296,12 +296,21 @@ Partial Public Class FormMain
 
         Return total
     End Function
-    Private Sub btnClearAll_Click(sender As Object, e As EventArgs)
+    Private Sub btnClearAll_Click(sender As Object, e As EventArgs) Handles btnClearAll.Click
         ClearAll()
         Me.txtConsolidatedPrompt.Text = ""
     End Sub
 
-    Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs)
+    Private Sub TreeView1_BeforeExpand(sender As Object, e As TreeViewCancelEventArgs) Handles TreeView1.BeforeExpand
+        _projectTreeManager.HandleTreeViewBeforeExpand(e)
+    End Sub
+
+    Private Sub TreeView1_AfterExpandOrCollapse(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterExpand, TreeView1.AfterCollapse
+        If e.Action = TreeViewAction.Collapse Then _projectTreeManager.HandleTreeViewAfterCollapse(e.Node)
+        If My.Settings.EnableQuickLoad AndAlso Not isPopulatingTreeView Then quickLoadManager.PersistExpansionStateToCacheAsync()
+    End Sub
+
+    Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
         If isPopulatingTreeView Then
             Exit Sub
         End If
@@ -320,7 +329,7 @@ Partial Public Class FormMain
         Return Regex.Matches(content, "\b\w+\b").Count
     End Function
 
-    Private Sub TreeView1_AfterCheck(sender As Object, e As TreeViewEventArgs)
+    Private Sub TreeView1_AfterCheck(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterCheck
 
         ' In search mode, ticks do not cascade to children and the counts are not refreshed.
         If IsSearchMode Then Exit Sub
@@ -440,7 +449,7 @@ Partial Public Class FormMain
 
             Dim doc As XDocument = XDocument.Load(xmlFilePath)
             Dim projectNode = doc.Elements("ProjectSettings").Elements("ProjectType").
-            FirstOrDefault(Function(e) e.Attribute("ProjectName").Value = projectName)
+            FirstOrDefault(Function(e) e.Attribute("name").Value = projectName)
 
             If projectNode Is Nothing Then
                 Return
@@ -481,7 +490,7 @@ Partial Public Class FormMain
 
             Dim doc As XDocument = XDocument.Load(xmlFilePath)
             Dim projectNode = doc.Elements("ProjectSettings").Elements("ProjectType").
-                                  FirstOrDefault(Function(e) e.Attribute("ProjectName").Value = projectName)
+                                  FirstOrDefault(Function(e) e.Attribute("name").Value = projectName)
 
             If projectNode Is Nothing Then
                 Return String.Empty
@@ -498,12 +507,12 @@ Partial Public Class FormMain
         Return String.Empty
     End Function
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles btnRemovefromPrePrompt.Click
         txtPrompt.Clear()
 
     End Sub
 
-    Private Sub btnSelectProject_Click(sender As Object, e As EventArgs)
+    Private Sub btnSelectProject_Click(sender As Object, e As EventArgs) Handles btnSelectProject.Click
         blinkTimer.Stop()
         btnSelectProject.BackColor = originalLoadButtonColor ' Reset the button color after loading
 
@@ -529,7 +538,7 @@ Partial Public Class FormMain
         Dim xmlFilePath As String = Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx")
         Dim doc As XDocument = XDocument.Load(xmlFilePath)
         Dim projectNode = doc.Elements("ProjectSettings").Elements("ProjectType").
-                            FirstOrDefault(Function(projectElement) projectElement.Attribute("Mode").Value = "Consolidator")
+                            FirstOrDefault(Function(projectElement) projectElement.Attribute("name").Value = cmbProjectType.SelectedItem?.ToString())
 
         If projectNode IsNot Nothing Then
             ' Save the selected path to the appropriate project type as the last opened path
@@ -720,6 +729,16 @@ Partial Public Class FormMain
         If isFormInitialized Then
             AdjustSplitContainer2Panel1Layout()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The window is flat and borderless, so each splitter bar is painted to show where to drag.
+    ''' </summary>
+    Private Sub SplitContainer_Paint(sender As Object, e As PaintEventArgs) Handles SplitContainer1.Paint, SplitContainer2.Paint
+        Dim container As SplitContainer = DirectCast(sender, SplitContainer)
+        Using brush As New SolidBrush(flatColours.SubMenuBorderColour)
+            e.Graphics.FillRectangle(brush, container.SplitterRectangle)
+        End Using
     End Sub
 
     Private Sub UpdateLabel3Position()

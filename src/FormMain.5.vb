@@ -89,7 +89,7 @@ Partial Public Class FormMain
         sortTimer.Stop()
     End Sub
 
-    Private Sub btnAddtoPrePrompt_Click(sender As Object, e As EventArgs)
+    Private Sub btnAddtoPrePrompt_Click(sender As Object, e As EventArgs) Handles btnAddtoPrePrompt.Click
         ' Ensure a project type is selected first
         If cmbProjectType.SelectedItem Is Nothing Then
             CustomMessageBox.ShowMessage("Please select a project type first.", "Project Required", True, 3000, CustomMessageBox.MessageType.Warning)
@@ -112,7 +112,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub SearchAndSelectToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SearchAndSelectToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SearchAndSelectToolStripMenuItem.Click
         ' Create a new instance of FormSearchandSelect
         Using searchForm As New FormSearchandSelect()
             ' Show the form as a dialog and check the result
@@ -367,7 +367,7 @@ Partial Public Class FormMain
         Next
     End Sub
 
-    Private Sub ClearAllHighlightsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ClearAllHighlightsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearAllHighlightsToolStripMenuItem.Click
 
         ' Get the root node of the tree
         Dim rootNode As TreeNodeCollection = TreeView1.Nodes
@@ -377,7 +377,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub HighlightSelectedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub HighlightSelectedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HighlightSelectedItemsToolStripMenuItem.Click
 
         ' Get the root node of the tree
         Dim root = TreeView1.Nodes
@@ -407,29 +407,29 @@ Partial Public Class FormMain
         Next
     End Sub
 
-    Private Sub SelectAllToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SelectAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SelectAllToolStripMenuItem.Click
 
         ' Only the first root node is set, and the tree must have at least one node.
         TreeView1.Nodes(0).Checked = True
 
     End Sub
 
-    Private Sub UnselectAllItemsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub UnselectAllItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UnselectAllItemsToolStripMenuItem.Click
 
         ' Only the first root node is set, and the tree must have at least one node.
         TreeView1.Nodes(0).Checked = False
 
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem2.Click
         _snapshotManager.HandleSaveSnapshotClick()
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem4.Click
         _snapshotManager.HandleLoadSnapshotClick()
     End Sub
 
-    Private Sub ManageProjectsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ManageProjectsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ManageProjectsToolStripMenuItem.Click
         ' Create and show the Manage Projects form as a modal dialog
         Dim manageProjectsForm As New FormManageProjects
         ' Project types are reloaded from ProjectSettings.pfpx after the dialog closes, whatever
@@ -440,40 +440,40 @@ Partial Public Class FormMain
         LoadProjectTypesFromXML(Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx"))
     End Sub
 
-    Private Sub ToolStripMenuItem5_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem5_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
         Dim managePrompts As New FormManagePrompts
         managePrompts.ShowDialog()
     End Sub
 
-    Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem6.Click
         Dim FormManagePromptShortcuts As New FormManagePromptShortcuts()
         AddHandler FormManagePromptShortcuts.ShortcutsUpdated, AddressOf OnShortcutsUpdated
         FormManagePromptShortcuts.ShowDialog()
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
         SavePrePrompt(txtPrompt.Text)
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem8_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem8.Click
         CopyTreeStructureToPrompt()
     End Sub
 
-    Private Sub AboutToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub AboutToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem1.Click
         Dim aboutform As New FormAbout
         aboutform.ShowDialog()
     End Sub
 
-    Private Sub ToolStripMenuItem9_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem9_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem9.Click
         Dim formRegister As New FormRegisterLicense
         formRegister.ShowDialog()
     End Sub
 
-    Private Sub ToolStripMenuItem11_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem11_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem11.Click
         Process.Start("https://www.softwarehouse.example/promptfusion")
     End Sub
 
-    Private Sub ToolStripMenuItem10_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem10_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem10.Click
         Process.Start("https://www.softwarehouse.example/promptfusion")
     End Sub
 
@@ -626,7 +626,7 @@ Partial Public Class FormMain
 
     End Sub
 
-    Private Sub TreeView1_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs)
+    Private Sub TreeView1_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
         ' Check if the tree is filtered and the node clicked is the root node.
         If isTreeFiltered AndAlso TreeView1.Nodes.Count > 0 AndAlso e.Node Is TreeView1.Nodes(0) Then
             Dim hitTestInfo = TreeView1.HitTest(e.Location)

@@ -517,7 +517,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub TreeView1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs)
+    Private Sub TreeView1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseDoubleClick
         ' ─────────────────────────────────────────────────────
         ' Double-click on a FILE with "external editor" enabled
         ' ─────────────────────────────────────────────────────
@@ -548,12 +548,12 @@ Partial Public Class FormMain
         My.Settings.Save()
     End Sub
 
-    Private Sub ToolStripMenuItem12_Click_1(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem12_Click_1(sender As Object, e As EventArgs) Handles ToolStripMenuItem12.Click
         ' Load most recent snapshot (renamed to "Restore Checks from selected last snapshot")
         _snapshotManager.HandleLoadMostRecentSnapshot()
     End Sub
 
-    Private Sub ToolStripMenuPreferences_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuPreferences_Click(sender As Object, e As EventArgs) Handles ToolStripMenuPreferences.Click
         Dim preferencesForm As New FormPreferences()
         preferencesForm.ShowDialog()
     End Sub

@@ -27,7 +27,7 @@ Partial Public Class FormMain
         Return InitialPath
     End Function
 
-    Private Sub mnuGenerateProjectScaffolding_Click(sender As Object, e As EventArgs)
+    Private Sub mnuGenerateProjectScaffolding_Click(sender As Object, e As EventArgs) Handles mnuGenerateProjectScaffolding.Click
         If cmbProjectType.SelectedItem Is Nothing OrElse String.IsNullOrWhiteSpace(InitialPath) Then
             CustomMessageBox.ShowMessage("Please load a project before proceeding with the Application Wizard.", "Project Not Loaded", True, SUGGESTIONS_IDLE_MS, MessageType.Warning)
             Exit Sub
