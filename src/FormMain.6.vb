@@ -636,6 +636,8 @@ Partial Public Class FormMain
 
         ' Walk through intermediate directories (all parts except the file name)
         For i As Integer = 0 To pathParts.Length - 2
+            ' A folder not loaded yet (lazy placeholder) is loaded first, so its real children are searched.
+            If currentNode.Nodes.Count = 1 AndAlso currentNode.Nodes(0).Text = "DUMMY" Then currentNode.Expand()
             Dim dirName As String = pathParts(i)
             Dim foundNode As TreeNode = Nothing
 
@@ -660,6 +662,11 @@ Partial Public Class FormMain
             currentNode = foundNode
         Next
 
+        ' The file's own folder is loaded too; a node that loading brought in is used as it is.
+        If currentNode.Nodes.Count = 1 AndAlso currentNode.Nodes(0).Text = "DUMMY" Then currentNode.Expand()
+        Dim loadedNode As TreeNode = _snapshotManager.FindNodeByTag(currentNode.Nodes, filePath)
+        If loadedNode IsNot Nothing Then Return loadedNode
+
         ' For the final part, create the file node.
         Dim fileName As String = Path.GetFileName(filePath)
         Dim newFileInfo As New FileInfo(filePath)
@@ -670,7 +677,6 @@ Partial Public Class FormMain
         fileNode.ImageIndex = iconIndex
         fileNode.SelectedImageIndex = iconIndex
 
-        ' No duplicate check here. The caller adds a node only when FindNodeByTag found none.
         currentNode.Nodes.Add(fileNode)
         Return fileNode
     End Function
