@@ -416,6 +416,8 @@ Public Class MainHelperPromptGenerator
     Public Sub AppendNodeToProjectTree(sb As StringBuilder,
                                        node As TreeNode,
                                        level As Integer)
+        ' The placeholder under a folder not loaded yet is no entry of the project.
+        If node.Tag Is Nothing AndAlso node.Text = "DUMMY" Then Return
         ' Each level adds two spaces.
         Dim indentation As New String(" "c, level * 2)
         ' A node with no next sibling is the last one and gets "└──".
