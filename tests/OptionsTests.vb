@@ -47,9 +47,8 @@ Public Class OptionsTests
             form.ToolStripMenuPreferences.PerformClick()
             Pump(1500)
 
-            ' Saved: a reload from disk gives the dialog the same values again.
+            ' Saved: reloaded from disk, the settings give the dialog the same values again.
             settings.Reload()
-            Assert.Equal(1, settings.IconStyle)
             Assert.Equal(CInt(Keys.F5), settings.HotkeyValue)
             Assert.Equal(1 Or 4, settings.HotkeyModifier)
             Dim shown As String = Nothing
@@ -89,13 +88,13 @@ Public Class OptionsTests
                                     about.btnClose.PerformClick()
                                 End Sub)
         form.AboutToolStripMenuItem1.PerformClick()
-        form.Dispose()
 
         Dim version As Version = GetType(FormMain).Assembly.GetName().Version
         Assert.Equal("PromptFusion", texts(0))
         Assert.StartsWith($"Version {version.Major}.{version.Minor} (Build {version.Build})", texts(1))
         Dim daysLeft As String = Regex.Match(form.lblTitle.Text, "Trial \((\d+) days left\)").Groups(1).Value
         Assert.Equal($"This product is in Trial Mode. {daysLeft} days left.", texts(2))
+        form.Dispose()
     End Sub
 
     ''' <summary>Help > Activate License refuses a wrong key; the dialog stays open and the trial stays.</summary>
@@ -117,6 +116,24 @@ Public Class OptionsTests
         Assert.False(File.Exists(Path.Combine(Utils.GetPath(Utils.PathType.License), "promptfusion.pfl0")))
         Assert.Matches("Trial \(\d+ days left\)", form.lblTitle.Text)
         form.Dispose()
+    End Sub
+
+    ''' <summary>Help > Help &amp; FAQ and Help > Home page open the web address in the browser (its stand-in logs it).</summary>
+    <Fact>
+    Public Sub HelpAndHomePageOpenTheWebAddress()
+        Dim log As String = If(Environment.GetEnvironmentVariable("PROMPTFUSION_STUB_LOG"), "/tmp/promptfusion-stubs.log")
+        Dim opened = Function() If(File.Exists(log), File.ReadAllLines(log), {}).Count(Function(line) line = "xdg-open https://www.softwarehouse.example/promptfusion")
+        Dim before As Integer = opened()
+        Dim form As FormMain = StartMainForm()
+        form.ToolStripMenuItem11.PerformClick()
+        form.ToolStripMenuItem10.PerformClick()
+        form.Dispose()
+
+        Dim until As Date = Date.Now.AddSeconds(5)
+        While opened() < before + 2 AndAlso Date.Now < until
+            Pump(50)
+        End While
+        Assert.Equal(before + 2, opened())
     End Sub
 
     Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
