@@ -697,6 +697,7 @@ Partial Public Class FormMain
         ' The folder opens only when the project is flagged and has a saved path.
         If IsLastOpenedProject AndAlso Not String.IsNullOrEmpty(InitialPath) Then
             OpenProjectFolder(InitialPath)
+            Utils.EnableControls(Utils.APP_CONTROLS.ALL_CONTROLS, True)
         End If
     End Sub
 
