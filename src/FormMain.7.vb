@@ -157,8 +157,9 @@ Partial Public Class FormMain
                 components.Dispose()
             End If
             ' Hotkey id 1 is released for this window's handle. It sits inside Try so the base
-            ' Dispose still runs in Finally.
-            UnregisterHotKey(Me.Handle, 1)
+            ' Dispose still runs in Finally. Application.Exit under Mono closes (and so disposes)
+            ' each form before disposing it again, when Me.Handle would throw.
+            If IsHandleCreated Then UnregisterHotKey(Me.Handle, 1)
         Finally
             MyBase.Dispose(disposing)
         End Try
