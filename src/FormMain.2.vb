@@ -144,6 +144,8 @@ Partial Public Class FormMain
             My.Settings.EnableTrayShortcut = True
             My.Settings.HotkeyModifier = 2  ' Ctrl
             My.Settings.HotkeyValue = VK_SNAPSHOT  ' PrintScreen key
+            ' Under Mono, Save stores a setting not yet read as empty, which would lose this default.
+            My.Settings.ExternalEditorArgs = "%1"
 
             ' Save our new settings
             My.Settings.Save()
