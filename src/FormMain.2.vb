@@ -144,8 +144,9 @@ Partial Public Class FormMain
             My.Settings.EnableTrayShortcut = True
             My.Settings.HotkeyModifier = 2  ' Ctrl
             My.Settings.HotkeyValue = VK_SNAPSHOT  ' PrintScreen key
-            ' Under Mono, Save stores a setting not yet read as empty, which would lose this default.
+            ' Under Mono, Save stores a setting not yet read as empty, which would lose these defaults.
             My.Settings.ExternalEditorArgs = "%1"
+            My.Settings.CustomFileHeaderText = "Content for the Prompt"
 
             ' Save our new settings
             My.Settings.Save()
