@@ -64,4 +64,24 @@ Friend Module TestHost
         File.WriteAllText(Path.Combine(root, "src", "deep", "helper.vb"), "Class Helper" & vbLf & "End Class")
         Return root
     End Function
+
+    ''' <summary>
+    ''' Answers the next Mono common dialog of type T (folder, open or save dialog) with OK once it
+    ''' shows: answer sets its result (SelectedPath, FileName) on the dialog object.
+    ''' </summary>
+    Friend Sub WhenDialogShown(Of T As CommonDialog)(answer As Action(Of T))
+        Dim poll As New Timer() With {.Interval = 50}
+        AddHandler poll.Tick, Sub()
+                                  For Each shown As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                                      Dim owner = shown.GetType().GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(shown)
+                                      If TypeOf owner Is T Then
+                                          poll.Dispose()
+                                          answer(DirectCast(owner, T))
+                                          shown.DialogResult = DialogResult.OK
+                                          Return
+                                      End If
+                                  Next
+                              End Sub
+        poll.Start()
+    End Sub
 End Module

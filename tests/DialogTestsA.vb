@@ -1,0 +1,106 @@
+Imports System.Xml.Linq
+
+Public Class DialogTestsA
+    Implements IDisposable
+
+    Private Shared ReadOnly SettingsFile As String = Path.Combine(SettingsFolder, "ProjectSettings.pfpx")
+
+    ''' <summary>Writes ProjectSettings.pfpx with one plain IncludeAll entry per (name, folder).</summary>
+    Private Shared Sub WriteProjects(ParamArray projects As String())
+        Directory.CreateDirectory(SettingsFolder)
+        Dim root As New XElement("ProjectSettings")
+        For i As Integer = 0 To projects.Length - 1 Step 2
+            root.Add(New XElement("ProjectType", New XAttribute("name", projects(i)), New XAttribute("innerProjectPath", ""),
+                New XElement("FileInclusion", New XElement("Mode", "IncludeAll")),
+                New XElement("LastOpenedPath", projects(i + 1)), New XElement("IsLastOpenedProject", "FALSE"),
+                New XElement("CompressionLevel", 0), New XElement("ShortSequence", 0)))
+        Next
+        root.Save(SettingsFile)
+    End Sub
+
+    ''' <summary>Selects the project in the combo, clicks Load and waits for the tree.</summary>
+    Private Shared Sub LoadProject(form As FormMain, name As String)
+        form.cmbProjectType.SelectedItem = name
+        form.btnSelectProject.PerformClick()
+        Dim until As Date = Date.Now.AddSeconds(10)
+        Do
+            Pump(50)
+        Loop While (form.TreeView1.Nodes.Count = 0 OrElse form._projectTreeManager.isPopulatingTreeView) AndAlso Date.Now < until
+    End Sub
+
+    Private Shared Function NodeTexts(nodes As TreeNodeCollection) As List(Of String)
+        Dim texts As New List(Of String)
+        For Each node As TreeNode In nodes
+            texts.Add(node.Text)
+            node.Expand()
+            texts.AddRange(NodeTexts(node.Nodes))
+        Next
+        Return texts
+    End Function
+
+    ''' <summary>Leaves no project marked as last opened (a later start would ask to reopen it) and no recent type.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        WriteProjects()
+        Global.PromptFusion.My.Settings.RecentProjectTypes?.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub ManageProjectsAddsEditsDeletesAndMainListFollows()
+        Dim folderA As String = MakeProjectFolder(), folderB As String = MakeProjectFolder()
+        File.WriteAllText(Path.Combine(folderB, "src", "notes.txt"), "Notes")
+        WriteProjects("Alpha", folderA, "Gamma", folderA)
+        Dim form As FormMain = StartMainForm()
+
+        WhenShown(Of FormManageProjects)(
+            Sub(dlg)
+                ' Add: the folder browser answers folderB, FormAddProject names it.
+                WhenDialogShown(Of FolderBrowserDialog)(Sub(d) d.SelectedPath = folderB)
+                WhenShown(Of FormAddProject)(Sub(add)
+                                                 add.txtProjectName.Text = "Beta"
+                                                 add.cboProjectType.Text = "Python Project"
+                                                 add.chkAddShortcut.Checked = True
+                                                 add.btnOK.PerformClick()
+                                             End Sub)
+                dlg.btnAdd.PerformClick()
+                Assert.Equal("Beta - Python Project", dlg.txtName.Text)
+                Assert.Equal(folderB, dlg.txtFolder.Text)
+                dlg.txtInnerPath.Text = "src"
+                dlg.cmbInclusionMode.SelectedIndex = 1
+                dlg.cmbCompression.SelectedIndex = 2
+                ' Exceptions from the library: the VB.NET row of ProjectExtensions.pfpx.
+                WhenShown(Of FormInclusionsExclusions)(
+                    Sub(ex)
+                        WhenShown(Of Extensions)(Sub(library)
+                                                     library.DataGridView1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "VB.NET").Selected = True
+                                                     library.btnOk.PerformClick()
+                                                 End Sub)
+                        ex.btnAddFromLibrary.PerformClick()
+                        Assert.Contains(".vb", ex.lstFileExtensions.Items.Cast(Of String)())
+                        ex.btnOK.PerformClick()
+                    End Sub)
+                dlg.btnExceptions.PerformClick()
+                ' Rename the first, delete the second.
+                dlg.lstProjects.SelectedIndex = 0
+                dlg.txtName.Text = "Alpha Renamed"
+                dlg.lstProjects.SelectedIndex = 1
+                WhenShown(Of CustomMessageBox)(Sub(box) box.btnOK.PerformClick())
+                dlg.btnDelete.PerformClick()
+                DismissMessages()
+                dlg.btnSave.PerformClick()
+                dlg.Close()
+            End Sub)
+        form.ManageProjectsToolStripMenuItem.PerformClick()
+
+        Assert.Equal({"Alpha Renamed", "Beta - Python Project"}, form.cmbProjectType.Items.Cast(Of String)())
+        Assert.Contains(form.ProjectsToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)(), Function(i) i.Text = "Beta - Python Project")
+        LoadProject(form, "Beta - Python Project")
+        Assert.Equal(2, FormMain.ActiveCompressionLevel)
+        ' Inner path src, ExcludeAll with .vb as the exception: only the .vb files below src.
+        Dim texts As List(Of String) = NodeTexts(form.TreeView1.Nodes)
+        Assert.Contains("main.vb", texts)
+        Assert.Contains("helper.vb", texts)
+        Assert.DoesNotContain("notes.txt", texts)
+        Assert.DoesNotContain("readme.md", texts)
+        form.Dispose()
+    End Sub
+End Class
