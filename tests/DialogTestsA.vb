@@ -22,6 +22,10 @@ Public Class DialogTestsA
     Private Shared Sub LoadProject(form As FormMain, name As String)
         form.cmbProjectType.SelectedItem = name
         form.btnSelectProject.PerformClick()
+        WaitForTree(form)
+    End Sub
+
+    Private Shared Sub WaitForTree(form As FormMain)
         Dim until As Date = Date.Now.AddSeconds(10)
         Do
             Pump(50)
@@ -41,6 +45,7 @@ Public Class DialogTestsA
     ''' <summary>Leaves no project marked as last opened (a later start would ask to reopen it) and no recent type.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         WriteProjects()
+        File.Delete(Path.Combine(SettingsFolder, "ApplicationSettings.pfpx"))
         Global.PromptFusion.My.Settings.RecentProjectTypes?.Clear()
     End Sub
 
@@ -101,6 +106,46 @@ Public Class DialogTestsA
         Assert.Contains("helper.vb", texts)
         Assert.DoesNotContain("notes.txt", texts)
         Assert.DoesNotContain("readme.md", texts)
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ApplicationWizardWritesThePastedScaffold()
+        Dim folder As String = MakeProjectFolder(), parent As String = MakeProjectFolder()
+        WriteProjects("Alpha", folder)
+        Dim form As FormMain = StartMainForm()
+        LoadProject(form, "Alpha")
+
+        ' FormAddProject asks for the parent folder of the new project folder.
+        WhenShown(Of FormAddProject)(Sub(add)
+                                         WhenDialogShown(Of FolderBrowserDialog)(Sub(d) d.SelectedPath = parent)
+                                         add.txtProjectName.Text = "Demo"
+                                         add.cboProjectType.Text = "Python Project"
+                                         add.btnOK.PerformClick()
+                                     End Sub)
+        DismissMessages() ' Project added
+        WhenShown(Of FormApplicationWizard)(Sub(wizard)
+                                                For page As Integer = 0 To 2 ' Description, type, options: the prompt is copied.
+                                                    wizard.btnNextStep.PerformClick()
+                                                Next
+                                                Assert.Contains("<ProjectScaffold>", Clipboard.GetText())
+                                                ' The user copies the LLM's answer, which the last page takes from the clipboard.
+                                                Clipboard.SetText("Sure!" & vbLf & "<ProjectScaffold><Folder name=""app""><File name=""main.py""><![CDATA[print('hi')]]></File></Folder>" &
+                                                                  "<File name=""README.md"">Notes</File></ProjectScaffold>")
+                                                wizard.btnNextStep.PerformClick()
+                                                DismissMessages() ' Success
+                                                wizard.btnNextStep.PerformClick() ' Complete
+                                            End Sub)
+        form.mnuGenerateProjectScaffolding.PerformClick()
+        WaitForTree(form)
+
+        Dim demo As String = Path.Combine(parent, "Demo")
+        Assert.Equal("print('hi')", File.ReadAllText(Path.Combine(demo, "app", "main.py")))
+        Assert.Equal("Notes", File.ReadAllText(Path.Combine(demo, "README.md")))
+        Assert.Equal("Demo - Python Project", form.cmbProjectType.SelectedItem)
+        Dim texts As List(Of String) = NodeTexts(form.TreeView1.Nodes)
+        Assert.Contains("main.py", texts)
+        Assert.Contains("README.md", texts)
         form.Dispose()
     End Sub
 End Class
