@@ -46,6 +46,8 @@ Public Class DialogTestsA
     Public Sub Dispose() Implements IDisposable.Dispose
         WriteProjects()
         File.Delete(Path.Combine(SettingsFolder, "ApplicationSettings.pfpx"))
+        Global.PromptFusion.My.Settings.RecentSearches?.Clear()
+        Global.PromptFusion.My.Settings.PinnedSearches?.Clear()
         Global.PromptFusion.My.Settings.RecentProjectTypes?.Clear()
     End Sub
 
@@ -146,6 +148,82 @@ Public Class DialogTestsA
         Dim texts As List(Of String) = NodeTexts(form.TreeView1.Nodes)
         Assert.Contains("main.py", texts)
         Assert.Contains("README.md", texts)
+        form.Dispose()
+    End Sub
+
+    ''' <summary>Opens Search and Select from the menu and lets answer fill it in.</summary>
+    Private Shared Sub Search(form As FormMain, answer As Action(Of FormSearchandSelect))
+        WhenShown(answer)
+        form.SearchAndSelectToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub SearchAndSelectTicksFiltersAndKeepsRecentAndPinnedSearches()
+        Dim folder As String = MakeProjectFolder()
+        File.WriteAllText(Path.Combine(folder, "old.md"), "a needle")
+        File.SetLastWriteTime(Path.Combine(folder, "old.md"), Date.Now.AddYears(-2))
+        File.WriteAllText(Path.Combine(folder, "new.md"), "a neeedle")
+        File.WriteAllText(Path.Combine(folder, "big.txt"), New String("x"c, 20000))
+        File.WriteAllText(Path.Combine(folder, "small.txt"), "x")
+        WriteProjects("Alpha", folder)
+        Dim form As FormMain = StartMainForm()
+        LoadProject(form, "Alpha")
+        Dim node = Function(name As String) form.GetAllNodes(form.TreeView1.Nodes).FirstOrDefault(Function(n) n.Text = name)
+
+        ' Content by regex, last month only, highlighted.
+        Search(form, Sub(dlg)
+                         dlg.cmbSearchInput.Text = "ne+dle"
+                         dlg.chkUseRegex.Checked = True
+                         dlg.chkDeepSearch.Checked = True
+                         dlg.chkEnableDateFilter.Checked = True
+                         dlg.btnOk.PerformClick()
+                     End Sub)
+        Assert.True(node("new.md").Checked)
+        Assert.NotEqual(form.TreeView1.BackColor, node("new.md").BackColor)
+        Assert.False(node("old.md").Checked OrElse node("readme.md").Checked)
+
+        ' Name by wildcard, 10 KB and more, tree filtered to the result.
+        form.btnClearAll.PerformClick()
+        Search(form, Sub(dlg)
+                         dlg.cmbSearchInput.Text = "*.txt"
+                         dlg.chkEnableFileSizeFilter.Checked = True
+                         dlg.nudMinSize.Value = 10
+                         dlg.chkApplyFilterToTree.Checked = True
+                         dlg.btnOk.PerformClick()
+                     End Sub)
+        Assert.Equal({folder.Split(Path.DirectorySeparatorChar).Last(), "big.txt"}, NodeTexts(form.TreeView1.Nodes))
+
+        ' Recent searches are offered; a pinned search is named, loaded back and deleted.
+        Search(form, Sub(dlg)
+                         Assert.Equal({"*.txt", "ne+dle"}, dlg.cmbSearchInput.Items.Cast(Of String)())
+                         dlg.cmbSearchInput.Text = "*.md"
+                         WhenShown(Of FormNameSearch)(Sub(nameDlg)
+                                                          nameDlg.Controls.OfType(Of TextBox)().First().Text = "Markdown"
+                                                          DirectCast(nameDlg.AcceptButton, Button).PerformClick()
+                                                      End Sub)
+                         DismissMessages()
+                         dlg.btnPinSearch.PerformClick()
+                         dlg.cmbSearchInput.Text = ""
+                         WhenShown(Of FormPinnedSearchesDialog)(Sub(pinned)
+                                                                    Assert.Equal("Markdown", pinned.lstSearches.Items(0).ToString())
+                                                                    pinned.btnOk.PerformClick()
+                                                                End Sub)
+                         dlg.btnShowPinned.PerformClick()
+                         Assert.Equal("*.md", dlg.cmbSearchInput.Text)
+                         WhenShown(Of FormPinnedSearchesDialog)(
+                             Sub(pinned)
+                                 ' A click on the X at the end of the row, confirmed.
+                                 Dim row As Rectangle = pinned.lstSearches.GetItemRectangle(0)
+                                 WhenShown(Of CustomMessageBox)(Sub(box) box.btnOK.PerformClick())
+                                 GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                     Invoke(pinned.lstSearches, {New MouseEventArgs(MouseButtons.Left, 1, row.Right - 10, row.Top + 5, 0)})
+                                 Assert.Equal(0, pinned.lstSearches.Items.Count)
+                                 pinned.btnCancel.PerformClick()
+                             End Sub)
+                         dlg.btnShowPinned.PerformClick()
+                         dlg.btnCancel.PerformClick()
+                     End Sub)
+        Assert.Equal(0, Global.PromptFusion.My.Settings.PinnedSearches.Count)
         form.Dispose()
     End Sub
 End Class
