@@ -226,4 +226,44 @@ Public Class DialogTestsA
         Assert.Equal(0, Global.PromptFusion.My.Settings.PinnedSearches.Count)
         form.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub TreeSelectionIsSavedAndLoadedAfterRestart()
+        Dim folder As String = MakeProjectFolder()
+        WriteProjects("Alpha", folder)
+        Dim form As FormMain = StartMainForm()
+        LoadProject(form, "Alpha")
+        Dim ticked = Function() form.GetAllNodes(form.TreeView1.Nodes).Where(Function(n) n.Checked AndAlso TypeOf n.Tag Is FileInfo).
+            Select(Function(n) DirectCast(n.Tag, FileInfo).Name).OrderBy(Function(n) n).ToList()
+        Dim root As TreeNode = form.TreeView1.Nodes(0)
+        root.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "src").Expand()
+        form.GetAllNodes(form.TreeView1.Nodes).First(Function(n) n.Text = "main.vb").Checked = True
+        root.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "readme.md").Checked = True
+
+        ' The save dialog opens in the project folder; the user keeps it.
+        Dim snapshot As String = Nothing
+        WhenDialogShown(Of SaveFileDialog)(Sub(d)
+                                               snapshot = Path.Combine(d.InitialDirectory, "selection.pftx")
+                                               d.FileName = snapshot
+                                           End Sub)
+        DismissMessages()
+        form.ToolStripMenuItem2.PerformClick()
+        Assert.True(File.Exists(snapshot))
+
+        form.Close()
+        DismissMessages() ' The offer to reopen the last project
+        form = StartMainForm()
+        LoadProject(form, "Alpha")
+        Assert.Empty(ticked())
+        WhenDialogShown(Of OpenFileDialog)(Sub(d) d.FileName = snapshot)
+        DismissMessages()
+        form.ToolStripMenuItem4.PerformClick()
+        Assert.Equal({"main.vb", "readme.md"}, ticked())
+
+        form.ClearAll()
+        DismissMessages()
+        form.ToolStripMenuItem12.PerformClick()
+        Assert.Equal({"main.vb", "readme.md"}, ticked())
+        form.Dispose()
+    End Sub
 End Class

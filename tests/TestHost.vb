@@ -67,7 +67,8 @@ Friend Module TestHost
 
     ''' <summary>
     ''' Answers the next Mono common dialog of type T (folder, open or save dialog) with OK once it
-    ''' shows: answer sets its result (SelectedPath, FileName) on the dialog object.
+    ''' shows: answer sets its result (SelectedPath, FileName) on the dialog object. A file dialog
+    ''' counts a plain close as Cancel, so its name goes through its own name box and Open/Save button.
     ''' </summary>
     Friend Sub WhenDialogShown(Of T As CommonDialog)(answer As Action(Of T))
         Dim poll As New Timer() With {.Interval = 50}
@@ -77,7 +78,14 @@ Friend Module TestHost
                                       If TypeOf owner Is T Then
                                           poll.Dispose()
                                           answer(DirectCast(owner, T))
-                                          shown.DialogResult = DialogResult.OK
+                                          Dim fileDialog As FileDialog = TryCast(owner, FileDialog)
+                                          If fileDialog Is Nothing Then
+                                              shown.DialogResult = DialogResult.OK
+                                          Else
+                                              Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(fileDialog)
+                                              DirectCast(field("fileNameComboBox"), ComboBox).Text = fileDialog.FileName
+                                              DirectCast(field("openSaveButton"), Button).PerformClick()
+                                          End If
                                           Return
                                       End If
                                   Next
