@@ -42,7 +42,7 @@ Public Class DialogTestsA
         Return texts
     End Function
 
-    ''' <summary>Leaves no project marked as last opened (a later start would ask to reopen it) and no recent type.</summary>
+    ''' <summary>Leaves no project marked as last opened (a later start would ask to reopen it), no wizard settings, recent types, searches or pins.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         WriteProjects()
         File.Delete(Path.Combine(SettingsFolder, "ApplicationSettings.pfpx"))
@@ -179,7 +179,7 @@ Public Class DialogTestsA
                          dlg.btnOk.PerformClick()
                      End Sub)
         Assert.True(node("new.md").Checked)
-        Assert.NotEqual(form.TreeView1.BackColor, node("new.md").BackColor)
+        Assert.Equal(Color.FromArgb(161, 236, 236), node("new.md").BackColor)
         Assert.False(node("old.md").Checked OrElse node("readme.md").Checked)
 
         ' Name by wildcard, 10 KB and more, tree filtered to the result.
