@@ -664,6 +664,11 @@ Partial Public Class FormMain
     ''' calling this.
     ''' </summary>
     Private Sub CheckAllChildNodes(ByVal parentNode As TreeNode, ByVal nodeChecked As Boolean)
+        ' A subfolder not loaded yet is loaded here too, so files deeper down get the check state.
+        If TypeOf parentNode.Tag Is DirectoryInfo AndAlso parentNode.Nodes.Count = 1 AndAlso parentNode.Nodes(0).Text = "DUMMY" Then
+            parentNode.Nodes.Clear()
+            _projectTreeManager.PopulateOneFolder(parentNode)
+        End If
         ' Iterate over each childNode in the Nodes collection of the parentNode
         For Each childNode As TreeNode In parentNode.Nodes
             childNode.Checked = nodeChecked
