@@ -306,8 +306,12 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub TreeView1_AfterExpandOrCollapse(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterExpand, TreeView1.AfterCollapse
-        If e.Action = TreeViewAction.Collapse Then _projectTreeManager.HandleTreeViewAfterCollapse(e.Node)
         If My.Settings.EnableQuickLoad AndAlso Not isPopulatingTreeView Then quickLoadManager.PersistExpansionStateToCacheAsync()
+    End Sub
+
+    ' Mono raises AfterCollapse with Action Unknown, so a collapse is told by the event itself.
+    Private Sub TreeView1_AfterCollapse(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterCollapse
+        _projectTreeManager.HandleTreeViewAfterCollapse(e.Node)
     End Sub
 
     Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
