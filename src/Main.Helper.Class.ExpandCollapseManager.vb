@@ -138,6 +138,7 @@ Public Class MainHelperProjectTreeManager
             If IsFileValid(file) = True Then
 
                 Dim newNode As New TreeNode(file.Name)
+                If My.Settings.IncludeWordCountInTreeView Then newNode.Text = $"{file.Name} ({_mainForm.CountWords(True, file.FullName)} words)"
                 newNode.Tag = file
                 Dim iconIndex As Integer = FormMain.iconManager.GetIconIndexForFile(file.FullName)
                 newNode.ImageIndex = iconIndex
