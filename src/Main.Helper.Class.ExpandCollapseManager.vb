@@ -465,7 +465,7 @@ Public Class MainHelperProjectTreeManager
 
         ' True for the whole rebuild, including snapshot restore, so code checking this flag
         ' can tell these expansions apart from user actions.
-        isPopulatingTreeView = True
+        _mainForm.isPopulatingTreeView = True
         _mainForm.Cursor = Cursors.WaitCursor
         _mainForm.TreeView1.Nodes.Clear()
 
@@ -541,7 +541,7 @@ Public Class MainHelperProjectTreeManager
                                       "• Add/edit projects via Projects > Manage Projects..., or" & vbCrLf &
                                       "• Select a project from the dropdown," & vbCrLf)
             ' Reset in Finally so a failed scan does not leave the flag stuck at True.
-            isPopulatingTreeView = False
+            _mainForm.isPopulatingTreeView = False
         End Try
 
     End Function
