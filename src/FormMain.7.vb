@@ -81,6 +81,16 @@ Partial Public Class FormMain
         ' compared ignoring case, so they are matched in the same form.
         Dim targetCanonical As String = CanonicalRelPath(targetRelativePath)
 
+        ' Folders on the way that are not loaded yet are loaded first, so a file deeper down is found.
+        Dim folder As TreeNode = If(TreeView1.Nodes.Count > 0, TreeView1.Nodes(0), Nothing)
+        For Each segment As String In targetCanonical.Split("\"c).Reverse().Skip(1).Reverse()
+            folder = folder?.Nodes.Cast(Of TreeNode)().FirstOrDefault(Function(n) TypeOf n.Tag Is DirectoryInfo AndAlso n.Text.Equals(segment, StringComparison.OrdinalIgnoreCase))
+            If folder IsNot Nothing AndAlso folder.Nodes.Count = 1 AndAlso folder.Nodes(0).Text = "DUMMY" Then
+                folder.Nodes.Clear()
+                _projectTreeManager.PopulateOneFolder(folder)
+            End If
+        Next
+
         For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)
             ' Only file nodes can match, so a saved folder path is never found. The first
             ' match in GetAllNodes order wins.
