@@ -306,8 +306,12 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub TreeView1_AfterExpandOrCollapse(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterExpand, TreeView1.AfterCollapse
-        If e.Action = TreeViewAction.Collapse Then _projectTreeManager.HandleTreeViewAfterCollapse(e.Node)
         If My.Settings.EnableQuickLoad AndAlso Not isPopulatingTreeView Then quickLoadManager.PersistExpansionStateToCacheAsync()
+    End Sub
+
+    ' Mono raises AfterCollapse with Action Unknown, so a collapse is told by the event itself.
+    Private Sub TreeView1_AfterCollapse(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterCollapse
+        _projectTreeManager.HandleTreeViewAfterCollapse(e.Node)
     End Sub
 
     Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
@@ -664,6 +668,11 @@ Partial Public Class FormMain
     ''' calling this.
     ''' </summary>
     Private Sub CheckAllChildNodes(ByVal parentNode As TreeNode, ByVal nodeChecked As Boolean)
+        ' A subfolder not loaded yet is loaded here too, so files deeper down get the check state.
+        If TypeOf parentNode.Tag Is DirectoryInfo AndAlso parentNode.Nodes.Count = 1 AndAlso parentNode.Nodes(0).Text = "DUMMY" Then
+            parentNode.Nodes.Clear()
+            _projectTreeManager.PopulateOneFolder(parentNode)
+        End If
         ' Iterate over each childNode in the Nodes collection of the parentNode
         For Each childNode As TreeNode In parentNode.Nodes
             childNode.Checked = nodeChecked

@@ -138,6 +138,7 @@ Public Class MainHelperProjectTreeManager
             If IsFileValid(file) = True Then
 
                 Dim newNode As New TreeNode(file.Name)
+                If My.Settings.IncludeWordCountInTreeView Then newNode.Text = $"{file.Name} ({_mainForm.CountWords(True, file.FullName)} words)"
                 newNode.Tag = file
                 Dim iconIndex As Integer = FormMain.iconManager.GetIconIndexForFile(file.FullName)
                 newNode.ImageIndex = iconIndex
@@ -464,7 +465,7 @@ Public Class MainHelperProjectTreeManager
 
         ' True for the whole rebuild, including snapshot restore, so code checking this flag
         ' can tell these expansions apart from user actions.
-        isPopulatingTreeView = True
+        _mainForm.isPopulatingTreeView = True
         _mainForm.Cursor = Cursors.WaitCursor
         _mainForm.TreeView1.Nodes.Clear()
 
@@ -540,7 +541,7 @@ Public Class MainHelperProjectTreeManager
                                       "• Add/edit projects via Projects > Manage Projects..., or" & vbCrLf &
                                       "• Select a project from the dropdown," & vbCrLf)
             ' Reset in Finally so a failed scan does not leave the flag stuck at True.
-            isPopulatingTreeView = False
+            _mainForm.isPopulatingTreeView = False
         End Try
 
     End Function
