@@ -437,8 +437,6 @@ Public Class MainHelperPromptGenerator
         Dim childIndent As String = indentation & If(level > 0 AndAlso node.NextNode IsNot Nothing, "│   ", If(level > 0, "    ", ""))
 
         For Each childNode As TreeNode In node.Nodes
-            ' The placeholder of a folder not loaded yet is no entry of the project.
-            If childNode.Tag Is Nothing AndAlso childNode.Text = "DUMMY" Then Continue For
             AppendNodeToProjectTree(sb, childNode, level + 1)
         Next
     End Sub
