@@ -669,10 +669,7 @@ Partial Public Class FormMain
     ''' </summary>
     Private Sub CheckAllChildNodes(ByVal parentNode As TreeNode, ByVal nodeChecked As Boolean)
         ' A subfolder not loaded yet is loaded here too, so files deeper down get the check state.
-        If TypeOf parentNode.Tag Is DirectoryInfo AndAlso parentNode.Nodes.Count = 1 AndAlso parentNode.Nodes(0).Text = "DUMMY" Then
-            parentNode.Nodes.Clear()
-            _projectTreeManager.PopulateOneFolder(parentNode)
-        End If
+        _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(parentNode, False, TreeViewAction.Unknown))
         ' Iterate over each childNode in the Nodes collection of the parentNode
         For Each childNode As TreeNode In parentNode.Nodes
             childNode.Checked = nodeChecked

@@ -85,10 +85,7 @@ Partial Public Class FormMain
         Dim folder As TreeNode = If(TreeView1.Nodes.Count > 0, TreeView1.Nodes(0), Nothing)
         For Each segment As String In targetCanonical.Split("\"c).Reverse().Skip(1).Reverse()
             folder = folder?.Nodes.Cast(Of TreeNode)().FirstOrDefault(Function(n) TypeOf n.Tag Is DirectoryInfo AndAlso n.Text.Equals(segment, StringComparison.OrdinalIgnoreCase))
-            If folder IsNot Nothing AndAlso folder.Nodes.Count = 1 AndAlso folder.Nodes(0).Text = "DUMMY" Then
-                folder.Nodes.Clear()
-                _projectTreeManager.PopulateOneFolder(folder)
-            End If
+            If folder IsNot Nothing Then _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(folder, False, TreeViewAction.Unknown))
         Next
 
         For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)
