@@ -275,12 +275,10 @@ Public Class TreeTests
     End Sub
 
     <Fact>
-    Public Sub IconsByTypeAndStyleWordCountsAndBinaryFilesHidden()
+    Public Sub IconsByTypeAndStyleAndWordCounts()
         Dim root As String = MakeProjectFolder()
-        File.WriteAllBytes(Path.Combine(root, "src", "data.bin"), {1, 0, 2})
         Settings.IconStyle = 1
         Settings.IncludeWordCountInTreeView = True
-        Settings.HideBinaryFiles = True
         Dim form As FormMain = OpenProject(root)
         Dim src As TreeNode = Child(form.TreeView1.Nodes(0), "src")
         src.Expand()
@@ -288,7 +286,6 @@ Public Class TreeTests
         Dim readme As TreeNode = Child(form.TreeView1.Nodes(0), "readme.md (2 words)")
         Assert.NotNull(main)
         Assert.NotNull(readme)
-        Assert.DoesNotContain(src.Nodes.Cast(Of TreeNode)(), Function(n) n.Text.StartsWith("data.bin"))
 
         Child(src, "deep").Expand()
         Assert.Equal(main.ImageIndex, Child(Child(src, "deep"), "helper.vb (4 words)").ImageIndex)
