@@ -345,6 +345,7 @@ Partial Public Class FormMain
         ' Cleanup global hot key
         If Not e.Cancel Then
             UnregisterHotKey(Me.Handle, 1)
+            NotifyIcon1.Visible = False ' Hide the tray icon
         End If
     End Sub
 

@@ -171,6 +171,7 @@ Public Class WindowProjectTests
         form.ExitToolStripMenuItem1.PerformClick()
         Pump()
         Assert.True(form.IsDisposed)
+        Assert.False(form.NotifyIcon1.Visible)
     End Sub
 
     <Fact>
