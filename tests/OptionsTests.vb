@@ -41,6 +41,18 @@ Public Class OptionsTests
                     prefs.txtExternalEditorPath.Text = "/usr/bin/editor"
                     prefs.txtExternalEditorArgs.Text = "-n %1"
                     chosen = Snapshot(prefs)
+                    ' A tray shortcut without a modifier key is refused, and the dialog stays open with its edits.
+                    Dim modifiers = {prefs.chkEnableTrayShortcut, prefs.chkModCtrl, prefs.chkModAlt, prefs.chkModShift}
+                    Dim states = modifiers.Select(Function(box) box.Checked).ToList()
+                    prefs.chkEnableTrayShortcut.Checked = True
+                    prefs.chkModCtrl.Checked = False : prefs.chkModAlt.Checked = False : prefs.chkModShift.Checked = False
+                    DismissMessages()
+                    prefs.btnOk.PerformClick()
+                    Assert.Equal(DialogResult.None, prefs.DialogResult)
+                    Assert.True(prefs.Visible)
+                    For i As Integer = 0 To 3
+                        modifiers(i).Checked = states(i)
+                    Next
                     prefs.btnOk.PerformClick()
                 End Sub)
             DismissMessages()
