@@ -248,6 +248,8 @@ Partial Public Class FormMain
             End If
 
             '  --- Recursive call for child nodes ---
+            ' A folder not loaded yet is loaded first, so its files are searched too.
+            _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
             If node.Nodes.Count > 0 Then
                 PerformAdvancedSearch(node.Nodes, criteria)
             End If
@@ -605,6 +607,13 @@ Partial Public Class FormMain
         End If
     End Sub
 
+    Private Sub LoadAllFolders(nodes As TreeNodeCollection)
+        For Each node As TreeNode In nodes
+            _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
+            LoadAllFolders(node.Nodes)
+        Next
+    End Sub
+
     Private Sub SelectDependenciesMenuItem_Click(sender As Object, e As EventArgs)
 
         Dim selectedNode As TreeNode = TreeView1.SelectedNode
@@ -617,6 +626,9 @@ Partial Public Class FormMain
 
         ' In grouped mode this can be a "--- " header string rather than a project name.
         Dim selectedType As String = cmbProjectType.SelectedItem.ToString()
+
+        ' Folders not loaded yet are loaded first, so dependencies in them can be found.
+        LoadAllFolders(TreeView1.Nodes)
 
         Using depForm As New FormDependencySelector(selectedNode, TreeView1, selectedType)
             If depForm.HasDependencies Then

@@ -424,7 +424,7 @@ Partial Public Class FormMain
 
         ' Only the selected node's children are rebuilt, not the whole tree.
         selectedNode.Nodes.Clear()
-        PopulateNode(selectedNode, New DirectoryInfo(dirPath))
+        _projectTreeManager.PopulateOneFolder(selectedNode)
         selectedNode.Expand()
     End Sub
 

@@ -266,12 +266,16 @@ Public Class MainHelperTreeSnapshotManager
 
     ''' <summary>
     ''' Depth-first, pre-order search returning the first node whose FileInfo FullName equals the
-    ''' tag. It descends into every node, including those without a FileInfo tag.
+    ''' tag. It descends into every node, including those without a FileInfo tag, and loads a
+    ''' folder on the tag's path that is not loaded yet.
     ''' </summary>
     Public Function FindNodeByTag(nodes As TreeNodeCollection, tag As String) As TreeNode
         For Each node As TreeNode In nodes
             If TypeOf node.Tag Is FileInfo AndAlso DirectCast(node.Tag, FileInfo).FullName = tag Then
                 Return node
+            End If
+            If TypeOf node.Tag Is DirectoryInfo AndAlso tag IsNot Nothing AndAlso tag.StartsWith(DirectCast(node.Tag, DirectoryInfo).FullName.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar, StringComparison.OrdinalIgnoreCase) Then
+                _form._projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
             End If
             Dim foundNode = FindNodeByTag(node.Nodes, tag)
             If foundNode IsNot Nothing Then

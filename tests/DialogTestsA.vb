@@ -165,6 +165,7 @@ Public Class DialogTestsA
         File.WriteAllText(Path.Combine(folder, "new.md"), "a neeedle")
         File.WriteAllText(Path.Combine(folder, "big.txt"), New String("x"c, 20000))
         File.WriteAllText(Path.Combine(folder, "small.txt"), "x")
+        File.WriteAllText(Path.Combine(folder, "src", "deep", "far.md"), "a needle")
         WriteProjects("Alpha", folder)
         Dim form As FormMain = StartMainForm()
         LoadProject(form, "Alpha")
@@ -179,6 +180,7 @@ Public Class DialogTestsA
                          dlg.btnOk.PerformClick()
                      End Sub)
         Assert.True(node("new.md").Checked)
+        Assert.True(node("far.md").Checked) ' in a folder not expanded yet
         Assert.Equal(Color.FromArgb(161, 236, 236), node("new.md").BackColor)
         Assert.False(node("old.md").Checked OrElse node("readme.md").Checked)
 
@@ -250,6 +252,8 @@ Public Class DialogTestsA
         form.ToolStripMenuItem2.PerformClick()
         Assert.True(File.Exists(snapshot))
 
+        ' Collapsed, src is not loaded again after the restart.
+        root.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "src").Collapse()
         form.Close()
         DismissMessages() ' The offer to reopen the last project
         form = StartMainForm()

@@ -133,7 +133,6 @@ Public Class DialogTestsB
         Dim folder As String = MakeProjectFolder()
         File.WriteAllText(Path.Combine(folder, "src", "main.vb"), "' see readme.md" & vbLf & "' import ""helper.vb""" & vbLf)
         Dim form As FormMain = OpenProject(folder)
-        Dim helper As TreeNode = FindNode(form, "src", "deep", "helper.vb")
         Dim method1Count, method2Count As Integer
         WhenShown(Of FormDependencySelector)(Sub(d)
                                                  method1Count = d.ClbDependencies.Items.Count
@@ -144,7 +143,7 @@ Public Class DialogTestsB
                                              End Sub)
         ClickItem(RightClick(form, FindNode(form, "src", "main.vb")), "Select Dependencies ...")
         Assert.Equal({2, 1}, {method1Count, method2Count})
-        Assert.True(helper.Checked)
+        Assert.True(FindNode(form, "src", "deep", "helper.vb").Checked)
         Dim project = XDocument.Load(Path.Combine(SettingsFolder, "ProjectSettings.pfpx")).Root.Element("ProjectType")
         Assert.Equal("Method2", project.Element("DependencyMethod").Value)
         Assert.Equal("src/deep/helper.vb", project.Element("DependencySelections").Element("SourceFile").Element("Dependency").@path)
@@ -173,15 +172,6 @@ Public Class DialogTestsB
         Assert.True(deep.IsExpanded)
         Assert.StartsWith("helper.vb", deep.Nodes(0).Text)
 
-        WhenShown(Of CustomInputBox)(Sub(box)
-                                         box.txtInput.Text = "notes.txt"
-                                         box.btnOK.PerformClick()
-                                     End Sub)
-        DismissMessages()
-        ClickItem(RightClick(form, src), "New File ...")
-        Assert.True(File.Exists(Path.Combine(folder, "src", "notes.txt")))
-        Assert.Contains(src.Nodes.Cast(Of TreeNode)(), Function(n) n.Text.StartsWith("notes.txt"))
-
         ClickItem(RightClick(form, src), "Locate")
         WaitFor(Function() StubLog().Contains("explorer.exe " & Path.Combine(folder, "src") & vbLf))
 
@@ -191,6 +181,17 @@ Public Class DialogTestsB
         WaitFor(Function() form.TreeView1.Nodes.Count > 0 AndAlso Not FindNode(form, "src").Nodes.Cast(Of TreeNode)().Any(Function(n) n.Text = "deep"))
         Dim folders = XDocument.Load(Path.Combine(SettingsFolder, "ProjectSettings.pfpx")).Root.Element("ProjectType").Element("FileInclusion").Element("IncludeAllExceptions").Element("folders")
         Assert.Equal("src\deep", folders.Element("folder").Value)
+
+        ' The new file shows; the excluded folder beside it stays hidden.
+        WhenShown(Of CustomInputBox)(Sub(box)
+                                         box.txtInput.Text = "notes.txt"
+                                         box.btnOK.PerformClick()
+                                     End Sub)
+        DismissMessages()
+        src = FindNode(form, "src")
+        ClickItem(RightClick(form, src), "New File ...")
+        Assert.True(File.Exists(Path.Combine(folder, "src", "notes.txt")))
+        Assert.Equal({"main.vb", "notes.txt"}, src.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text.Split(" "c)(0)).OrderBy(Function(t) t))
         form.Dispose()
     End Sub
 
