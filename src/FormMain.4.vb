@@ -251,6 +251,9 @@ Partial Public Class FormMain
 
 
         Utils.SavePromptHistory(txtPrompt.Text.Trim())
+        ' The list < and > step through is read again, so it holds this prompt too.
+        promptHistory = GetPromptHistoryList()
+        currentHistoryIndex = 0
 
         ' Save project-specific prompt
         If My.Settings.RememberPromptSpecificToProject AndAlso cmbProjectType.SelectedItem IsNot Nothing Then

@@ -137,7 +137,7 @@ Public Class PromptTests
             "<Prompt date=""2024-01-03 10:00:00"" IsPinned=""False"">newest</Prompt>" &
             "<Prompt date=""2024-01-02 10:00:00"" IsPinned=""False"">middle</Prompt>" &
             "</History></Prompts>")
-        Dim form As FormMain = StartMainForm()
+        Dim form As FormMain = StartWithProjects(MakeProjectFolder(), ("History", 0))
 
         Assert.Equal("newest", form.txtPrompt.Text)
         form.btnPrevPromptinHistory.PerformClick()
@@ -146,6 +146,14 @@ Public Class PromptTests
         Assert.Equal("oldest", form.txtPrompt.Text)
         form.btnNextPromptinHistory.PerformClick()
         Assert.Equal("middle", form.txtPrompt.Text)
+
+        ' A prompt created in this session joins the list as its newest entry.
+        LoadProject(form, "History", False)
+        form.txtPrompt.Text = "today" : Generate(form)
+        form.btnPrevPromptinHistory.PerformClick()
+        Assert.Equal("newest", form.txtPrompt.Text)
+        form.btnNextPromptinHistory.PerformClick()
+        Assert.Equal("today", form.txtPrompt.Text)
         form.Dispose()
     End Sub
 
