@@ -672,7 +672,7 @@ Partial Public Class FormMain
     ''' </summary>
     Private Sub CheckAllChildNodes(ByVal parentNode As TreeNode, ByVal nodeChecked As Boolean)
         ' A subfolder not loaded yet is loaded here too, so files deeper down get the check state.
-        _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(parentNode, False, TreeViewAction.Unknown))
+        _projectTreeManager.LoadFolder(parentNode)
         ' Iterate over each childNode in the Nodes collection of the parentNode
         For Each childNode As TreeNode In parentNode.Nodes
             childNode.Checked = nodeChecked

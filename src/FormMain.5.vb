@@ -249,7 +249,7 @@ Partial Public Class FormMain
 
             '  --- Recursive call for child nodes ---
             ' A folder not loaded yet is loaded first, so its files are searched too.
-            _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
+            _projectTreeManager.LoadFolder(node)
             If node.Nodes.Count > 0 Then
                 PerformAdvancedSearch(node.Nodes, criteria)
             End If
@@ -609,7 +609,7 @@ Partial Public Class FormMain
 
     Private Sub LoadAllFolders(nodes As TreeNodeCollection)
         For Each node As TreeNode In nodes
-            _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
+            _projectTreeManager.LoadFolder(node)
             LoadAllFolders(node.Nodes)
         Next
     End Sub

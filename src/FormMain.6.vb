@@ -637,7 +637,7 @@ Partial Public Class FormMain
         ' Walk through intermediate directories (all parts except the file name)
         For i As Integer = 0 To pathParts.Length - 2
             ' A folder not loaded yet (lazy placeholder) is loaded first, so its real children are searched.
-            _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(currentNode, False, TreeViewAction.Unknown))
+            _projectTreeManager.LoadFolder(currentNode)
             Dim dirName As String = pathParts(i)
             Dim foundNode As TreeNode = Nothing
 
@@ -663,7 +663,7 @@ Partial Public Class FormMain
         Next
 
         ' The file's own folder is loaded too; a node that loading brought in is used as it is.
-        _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(currentNode, False, TreeViewAction.Unknown))
+        _projectTreeManager.LoadFolder(currentNode)
         Dim loadedNode As TreeNode = _snapshotManager.FindNodeByTag(currentNode.Nodes, filePath)
         If loadedNode IsNot Nothing Then Return loadedNode
 

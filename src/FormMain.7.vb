@@ -85,7 +85,7 @@ Partial Public Class FormMain
         Dim folder As TreeNode = If(TreeView1.Nodes.Count > 0, TreeView1.Nodes(0), Nothing)
         For Each segment As String In targetCanonical.Split("\"c).Reverse().Skip(1).Reverse()
             folder = folder?.Nodes.Cast(Of TreeNode)().FirstOrDefault(Function(n) TypeOf n.Tag Is DirectoryInfo AndAlso n.Text.Equals(segment, StringComparison.OrdinalIgnoreCase))
-            If folder IsNot Nothing Then _projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(folder, False, TreeViewAction.Unknown))
+            If folder IsNot Nothing Then _projectTreeManager.LoadFolder(folder)
         Next
 
         For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)

@@ -16,7 +16,13 @@ Public Class MainHelperProjectTreeManager
     ''' Handles the actual population of the TreeView when a directory node is expanded.
     ''' </summary>
     Public Sub HandleTreeViewBeforeExpand(e As TreeViewCancelEventArgs)
-        Dim node = e.Node
+        LoadFolder(e.Node)
+    End Sub
+
+    ''' <summary>
+    ''' Loads a folder node that still holds the placeholder; any other node is left as it is.
+    ''' </summary>
+    Public Sub LoadFolder(node As TreeNode)
 
         ' Check if this is a directory node with the placeholder
         If node IsNot Nothing AndAlso

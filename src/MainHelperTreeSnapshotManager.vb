@@ -275,7 +275,7 @@ Public Class MainHelperTreeSnapshotManager
                 Return node
             End If
             If TypeOf node.Tag Is DirectoryInfo AndAlso tag IsNot Nothing AndAlso tag.StartsWith(DirectCast(node.Tag, DirectoryInfo).FullName.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar, StringComparison.OrdinalIgnoreCase) Then
-                _form._projectTreeManager.HandleTreeViewBeforeExpand(New TreeViewCancelEventArgs(node, False, TreeViewAction.Unknown))
+                _form._projectTreeManager.LoadFolder(node)
             End If
             Dim foundNode = FindNodeByTag(node.Nodes, tag)
             If foundNode IsNot Nothing Then
