@@ -412,15 +412,8 @@ Partial Public Class FormMain
     Private Sub RefreshTreeView()
         Dim selectedNode As TreeNode = TreeView1.SelectedNode
         If selectedNode Is Nothing Then Return
-
-        Dim dirPath As String
-        If TypeOf selectedNode.Tag Is DirectoryInfo Then
-            dirPath = DirectCast(selectedNode.Tag, DirectoryInfo).FullName
-        ElseIf TypeOf selectedNode.Tag Is FileInfo Then
-            dirPath = DirectCast(selectedNode.Tag, FileInfo).DirectoryName
-        Else
-            Return
-        End If
+        ' New File is offered on folders only; the folder is refilled with the project's rules.
+        If Not TypeOf selectedNode.Tag Is DirectoryInfo Then Return
 
         ' Only the selected node's children are rebuilt, not the whole tree.
         selectedNode.Nodes.Clear()
