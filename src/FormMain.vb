@@ -273,13 +273,6 @@ Partial Public Class FormMain
     ) As Integer
     End Function
 
-    <StructLayout(LayoutKind.Sequential)>
-    Private Structure MARGINS
-        Public cxLeftWidth As Integer
-        Public cxRightWidth As Integer
-        Public cyTopHeight As Integer
-        Public cyBottomHeight As Integer
-    End Structure
     <DllImport("dwmapi.dll")> Private Shared Function DwmExtendFrameIntoClientArea(hWnd As IntPtr, ByRef pMarInset As MARGINS) As Integer
     End Function
     <DllImport("dwmapi.dll")> Private Shared Function DwmSetWindowAttribute(hwnd As IntPtr, attr As Integer, ByRef attrValue As Integer, attrSize As Integer) As Integer

@@ -345,7 +345,7 @@ Public Class Utils
 
     ' DWM API calls to enable shadow
     <StructLayout(LayoutKind.Sequential)>
-    Private Structure MARGINS
+    Friend Structure MARGINS
         Public cxLeftWidth As Integer
         Public cxRightWidth As Integer
         Public cyTopHeight As Integer
