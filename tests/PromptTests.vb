@@ -8,12 +8,6 @@ Public Class PromptTests
         File.Delete(Path.Combine(SettingsFolder, "ProjectSettings.pfpx"))
     End Sub
 
-    Private Shared ReadOnly Property Settings As Global.PromptFusion.My.MySettings
-        Get
-            Return Global.PromptFusion.My.Settings
-        End Get
-    End Property
-
     ''' <summary>Writes one ProjectSettings.pfpx entry per (name, compression) on the same folder, then starts the main window.</summary>
     Private Shared Function StartWithProjects(folder As String, ParamArray projects As (Name As String, Compression As Integer)()) As FormMain
         Directory.CreateDirectory(SettingsFolder)

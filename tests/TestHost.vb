@@ -10,6 +10,12 @@ Friend Module TestHost
         End Get
     End Property
 
+    Friend ReadOnly Property Settings As Global.PromptFusion.My.MySettings
+        Get
+            Return Global.PromptFusion.My.Settings
+        End Get
+    End Property
+
     ''' <summary>
     ''' FormMain made as SingleInstanceController.OnCreateMainForm makes it, and shown so that
     ''' its Load runs.

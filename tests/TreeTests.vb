@@ -29,12 +29,6 @@ Public Class TreeTests
         Settings.HideBinaryFiles = False
     End Sub
 
-    Private Shared ReadOnly Property Settings As Global.PromptFusion.My.MySettings
-        Get
-            Return Global.PromptFusion.My.Settings
-        End Get
-    End Property
-
     ''' <summary>A project "Tree" on root, chosen in the combo and loaded with btnSelectProject.</summary>
     Private Shared Function OpenProject(root As String) As FormMain
         Directory.CreateDirectory(SettingsFolder)

@@ -9,7 +9,6 @@ Imports Microsoft.VisualBasic.ApplicationServices
 Public Class WindowProjectTests
     Implements IDisposable
 
-    Private Shared ReadOnly Property Settings As Global.PromptFusion.My.MySettings = Global.PromptFusion.My.MySettings.Default
     Private Shared ReadOnly Property SettingsFile As String = Path.Combine(SettingsFolder, "ProjectSettings.pfpx")
 
     ''' <summary>Leaves no project to reopen (its prompt would wait) and the settings changed here at their defaults.</summary>
