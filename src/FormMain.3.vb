@@ -456,7 +456,7 @@ Partial Public Class FormMain
             End If
 
         Catch ex As Exception
-
+            CustomMessageBox.ShowMessage($"Error loading projects: {ex.Message}", "Load Error", True, 5000, CustomMessageBox.MessageType.ErrorMessage)
         End Try
     End Sub
 

@@ -49,9 +49,8 @@ Partial Public Class FormMain
 
             ' **DEFAULT SELECTION LOGIC**
             If cmbProjectType.Items.Count > 0 Then
-                ' Index 0 is always a "--- " header, so after grouping the selected item is a
-                ' header, not a project.
-                cmbProjectType.SelectedIndex = 0
+                ' Index 0 is always a "--- " header, so the first project is the one after it.
+                cmbProjectType.SelectedIndex = 1
             End If
             ' Override the message for this mode.
             sortMessage = "Sort order: Grouped by Project Type"
@@ -437,6 +436,7 @@ Partial Public Class FormMain
         ' Project types are reloaded from ProjectSettings.pfpx after the dialog closes, whatever
         ' result it returned.
         manageProjectsForm.ShowDialog()
+        manageProjectsForm.Dispose()
 
         'update UI
         LoadProjectTypesFromXML(Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx"))
@@ -445,12 +445,14 @@ Partial Public Class FormMain
     Private Sub ToolStripMenuItem5_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
         Dim managePrompts As New FormManagePrompts
         managePrompts.ShowDialog()
+        managePrompts.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem6.Click
         Dim FormManagePromptShortcuts As New FormManagePromptShortcuts()
         AddHandler FormManagePromptShortcuts.ShortcutsUpdated, AddressOf OnShortcutsUpdated
         FormManagePromptShortcuts.ShowDialog()
+        FormManagePromptShortcuts.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
@@ -464,6 +466,7 @@ Partial Public Class FormMain
     Private Sub AboutToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem1.Click
         Dim aboutform As New FormAbout
         aboutform.ShowDialog()
+        aboutform.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem9_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem9.Click
@@ -663,12 +666,14 @@ Partial Public Class FormMain
         If e.Button = MouseButtons.Right Then
             TreeView1.SelectedNode = e.Node
             ' A new menu is built on every right-click, so its items always match the clicked
-            ' node's type and the current settings.
+            ' node's type and the current settings. The previous one is closed by now.
+            lastTreeContextMenu?.Dispose()
             Dim contextMenu As New ContextMenuStrip With {
             .Renderer = flatRenderer,
             .BackColor = flatColours.SubMenuBackColour,
             .ForeColor = flatColours.ForeColour
         }
+            lastTreeContextMenu = contextMenu
 
             ' File-specific options
             If TypeOf e.Node.Tag Is FileInfo Then

@@ -412,8 +412,10 @@ Partial Public Class FormMain
     Private Sub RefreshTreeView()
         Dim selectedNode As TreeNode = TreeView1.SelectedNode
         If selectedNode Is Nothing Then Return
-        ' New File is offered on folders only; the folder is refilled with the project's rules.
-        If Not TypeOf selectedNode.Tag Is DirectoryInfo Then Return
+        ' A file node's new file lands in its containing folder, so that folder is refilled with
+        ' the project's rules.
+        If TypeOf selectedNode.Tag Is FileInfo Then selectedNode = selectedNode.Parent
+        If selectedNode Is Nothing OrElse Not TypeOf selectedNode.Tag Is DirectoryInfo Then Return
 
         ' Only the selected node's children are rebuilt, not the whole tree.
         selectedNode.Nodes.Clear()
@@ -463,8 +465,9 @@ Partial Public Class FormMain
         AddHandler quickEditor.FormClosed, Sub(s As Object, args As FormClosedEventArgs)
                                            End Sub
 
-        ' 6. Show the QuickEditorForm as a modeless dialog.
-        quickEditor.Show()
+        ' 6. Show the QuickEditorForm as a modeless dialog, unless it closed (and was disposed)
+        ' because the file could not be read.
+        If Not quickEditor.IsDisposed Then quickEditor.Show()
     End Sub
 
     Private Sub ExternalEditorMenuItem_Click(sender As Object, e As EventArgs)
@@ -531,7 +534,7 @@ Partial Public Class FormMain
         Dim quickEditor As New QuickEditorForm(selectedFile.FullName)
         AddHandler quickEditor.FormClosed, Sub(s As Object, args As FormClosedEventArgs)
                                            End Sub
-        quickEditor.Show()
+        If Not quickEditor.IsDisposed Then quickEditor.Show()
     End Sub
 
     Private Sub ToolStripMenuItem12_Click(sender As Object, e As EventArgs)
@@ -549,6 +552,7 @@ Partial Public Class FormMain
     Private Sub ToolStripMenuPreferences_Click(sender As Object, e As EventArgs) Handles ToolStripMenuPreferences.Click
         Dim preferencesForm As New FormPreferences()
         preferencesForm.ShowDialog()
+        preferencesForm.Dispose()
     End Sub
 
     Private Sub btnIdentifyDebugfiles_Click(sender As Object, e As EventArgs) Handles btnIdentifyDebugfiles.Click

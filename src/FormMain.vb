@@ -47,6 +47,8 @@ Partial Public Class FormMain
     'Shift select logic
     Private lastClickedNode As TreeNode = Nothing
     Private isShiftSelecting As Boolean = False
+    ' The tree's last right-click menu, disposed when the next one is built.
+    Private lastTreeContextMenu As ContextMenuStrip
 
     'Initialize the flat color table
     Private ReadOnly flatColours As New FlatColorTable()

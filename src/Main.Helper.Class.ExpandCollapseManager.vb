@@ -257,10 +257,11 @@ Public Class MainHelperProjectTreeManager
             ' In ExcludeAll mode, folders are skipped unless *they* are
             ' explicitly listed—then we keep traversing deeper.
             For Each rule As String In ruleList
-                ' A folder is kept only if it equals a listed folder or lies beneath one.
-                ' Files matched by extension or by "file:" inside an unlisted folder are never
-                ' reached through this walk.
-                If rule.StartsWith("folder:") AndAlso folderMatches(rule) Then
+                ' A folder is kept only if it equals a listed folder, lies beneath one, or lies
+                ' on the way to one. Files matched by extension or by "file:" inside an unlisted
+                ' folder are never reached through this walk.
+                If rule.StartsWith("folder:") AndAlso (folderMatches(rule) OrElse
+                    rule.Substring("folder:".Length).StartsWith(relativeDirPath & "\", StringComparison.OrdinalIgnoreCase)) Then
                     Return True
                 End If
             Next
@@ -512,20 +513,23 @@ Public Class MainHelperProjectTreeManager
             ' ---- POPULATE THE TREEVIEW: Fast synchronous operation on the main UI thread ----
 
             _mainForm.TreeView1.BeginUpdate() ' Use BeginUpdate for an additional performance boost.
+            Try
 
-            ' FIRST: Add all the nodes to the tree ...
-            PopulateTreeViewFromData(treeDataRoot, Nothing, 0) ' show 1 levels deep initially
+                ' FIRST: Add all the nodes to the tree ...
+                PopulateTreeViewFromData(treeDataRoot, Nothing, 0) ' show 1 levels deep initially
 
-            If _mainForm.TreeView1.Nodes.Count > 0 Then
-                Dim rootNode As TreeNode = _mainForm.TreeView1.Nodes(0)
-                rootNode.Expand()
-                _mainForm.TreeView1.TopNode = rootNode
-                _mainForm.TreeView1.SelectedNode = rootNode
-            End If
+                If _mainForm.TreeView1.Nodes.Count > 0 Then
+                    Dim rootNode As TreeNode = _mainForm.TreeView1.Nodes(0)
+                    rootNode.Expand()
+                    _mainForm.TreeView1.TopNode = rootNode
+                    _mainForm.TreeView1.SelectedNode = rootNode
+                End If
 
-            ' RestoreExpansionSnapshot does its own Begin/EndUpdate, so this batch has to be
-            ' closed first.
-            _mainForm.TreeView1.EndUpdate() ' This one fast call triggers the update.
+            Finally
+                ' RestoreExpansionSnapshot does its own Begin/EndUpdate, so this batch has to be
+                ' closed first, and it is closed even when populating throws.
+                _mainForm.TreeView1.EndUpdate() ' This one fast call triggers the update.
+            End Try
 
             ' THIRD: OK, nodes loaded, now we can restore the manual expand/collapse
 

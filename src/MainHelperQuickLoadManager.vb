@@ -269,10 +269,11 @@ Public Class MainHelperQuickLoadManager
 
         ' 3) For children that exist in both, compare if they are directories => do a deeper compare
         For Each liveChild In liveChildrenByPath.Values
-            ' Only directories present in both trees are recursed, so an added directory gets a
-            ' single action and its contents get none. Files present in both produce no action.
-            If liveChild.IsDirectory AndAlso cachedChildrenByPath.ContainsKey(liveChild.FullPath) Then
-                Dim cachedChild As SerializableTreeNode = cachedChildrenByPath(liveChild.FullPath)
+            ' An added directory is compared with an empty one, so its contents are added under
+            ' it. Files present in both produce no action.
+            If liveChild.IsDirectory Then
+                Dim cachedChild As SerializableTreeNode = Nothing
+                If Not cachedChildrenByPath.TryGetValue(liveChild.FullPath, cachedChild) Then cachedChild = New SerializableTreeNode With {.FullPath = liveChild.FullPath}
                 ' Recursively compare subtrees
                 CompareTrees(liveChild, cachedChild, diffs)
             End If
@@ -495,8 +496,13 @@ Public Class MainHelperQuickLoadManager
                 Dim cachedContent As String = Await Task.Run(Function() File.ReadAllText(cacheFile))
                 Dim rootNode As SerializableTreeNode = Await Task.Run(Function() JsonConvert.DeserializeObject(Of SerializableTreeNode)(cachedContent))
                 _mainForm.TreeView1.BeginUpdate()
-                PopulateTreeViewFromSerializableNode(rootNode, Nothing)
-                _mainForm.TreeView1.EndUpdate()
+                ' A cache that reads as nothing throws here; Finally still lets the tree redraw for
+                ' the fallback rebuild.
+                Try
+                    PopulateTreeViewFromSerializableNode(rootNode, Nothing)
+                Finally
+                    _mainForm.TreeView1.EndUpdate()
+                End Try
                 If _mainForm.TreeView1.Nodes.Count > 0 Then
                     Dim topLevelNode = _mainForm.TreeView1.Nodes(0)
                     If topLevelNode.IsExpanded Then

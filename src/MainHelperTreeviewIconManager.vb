@@ -201,6 +201,8 @@ Public Class MainHelperTreeViewIconManager
                 g.DrawPath(pen, documentPath)
                 g.DrawPath(pen, foldPath)
             End Using
+            documentPath.Dispose()
+            foldPath.Dispose()
 
         End Using
         Return bmp

@@ -219,6 +219,7 @@ Public Class TreeTests
     <Fact>
     Public Sub DoubleClickOpensQuickEditorOrTheExternalEditor()
         Dim root As String = MakeProjectFolder()
+        File.WriteAllText(Path.Combine(root, "gone.md"), "gone")
         Dim form As FormMain = OpenProject(root)
         Dim readme As TreeNode = Child(form.TreeView1.Nodes(0), "readme.md")
         Click(form.TreeView1, readme, False)
@@ -226,6 +227,15 @@ Public Class TreeTests
         Dim quickEditor As QuickEditorForm = Application.OpenForms.OfType(Of QuickEditorForm)().Single()
         Assert.Equal("Readme text", quickEditor.txtEditor.Text)
         quickEditor.Close()
+        ' A file that can no longer be read gives its error and no editor.
+        File.Delete(Path.Combine(root, "gone.md"))
+        DismissMessages()
+        Dim gone As TreeNode = Child(form.TreeView1.Nodes(0), "gone.md")
+        Click(form.TreeView1, gone, False)
+        Click(form.TreeView1, gone, False, 2)
+        Pump(100)
+        Assert.Empty(Application.OpenForms.OfType(Of QuickEditorForm)())
+        Click(form.TreeView1, readme, False)
 
         Dim script As String = Path.Combine(Path.GetTempPath(), $"pf-editor-{Guid.NewGuid():N}.sh")
         Dim argsFile As String = script & ".args"
@@ -254,6 +264,8 @@ Public Class TreeTests
         Child(form.TreeView1.Nodes(0), "src").Expand()
         Pump(300)
         File.WriteAllText(Path.Combine(root, "added.txt"), "new")
+        Directory.CreateDirectory(Path.Combine(root, "newdir"))
+        File.WriteAllText(Path.Combine(root, "newdir", "inner.txt"), "new")
         form = Reopen(form)
 
         ' The cache holds the whole tree (no placeholders) and the expansion left in it.
@@ -265,6 +277,17 @@ Public Class TreeTests
             Pump(50)
         Loop
         Assert.NotNull(Child(form.TreeView1.Nodes(0), "added.txt"))
+        Assert.NotNull(Child(Child(form.TreeView1.Nodes(0), "newdir"), "inner.txt"))
+
+        ' An empty cache falls back to a full load, and the tree is drawn again.
+        Dim cache As String = Directory.GetFiles(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "PromptFusion", "Cache")).Single(Function(c) File.ReadAllText(c).Contains(Path.GetFileName(root)))
+        until = Date.Now.AddSeconds(5)
+        Do While Not File.ReadAllText(cache).Contains("inner.txt") AndAlso Date.Now < until
+            Pump(50)
+        Loop
+        File.WriteAllText(cache, "")
+        form = Reopen(form)
+        Assert.True(Child(form.TreeView1.Nodes(0), "src").Bounds.Top > 0)
         form.Dispose()
     End Sub
 

@@ -269,6 +269,7 @@ Public Class WindowProjectTests
         For Each order In expected
             form.btnSortProjects.PerformClick()
             Assert.Equal(order, form.cmbProjectType.Items.Cast(Of String)())
+            Assert.Equal(order.First(Function(item) Not item.StartsWith("--- ")), form.cmbProjectType.SelectedItem)
         Next
         form.Dispose()
     End Sub
@@ -316,6 +317,24 @@ Public Class WindowProjectTests
         Assert.Contains("helper.vb", tree)
         Assert.DoesNotContain("image.dat", tree)
         Assert.DoesNotContain("blob.bin", tree)
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ExcludeAllShowsAListedFolderBelowUnlistedOnes()
+        Dim folder As String = MakeProjectFolder()
+        Directory.CreateDirectory(Path.Combine(folder, "src", "deep", "inner"))
+        File.WriteAllText(Path.Combine(folder, "src", "deep", "inner", "listed.txt"), "listed")
+        Dim rules As New XElement("FileInclusion", New XElement("Mode", "ExcludeAll"),
+            New XElement("ExcludeAllExceptions", New XElement("folders", New XElement("folder", "src\deep\inner"))))
+        WriteProjects(Project("Nested - Web", folder, inclusion:=rules))
+        Dim form As FormMain = StartMainForm()
+        form.btnSelectProject.PerformClick()
+        TreeOf(form)
+        form.TreeView1.Nodes(0).ExpandAll()
+        Dim tree As List(Of String) = form.GetAllNodes(form.TreeView1.Nodes).Select(Function(n) n.Text).ToList()
+        Assert.Contains("listed.txt", tree)
+        Assert.DoesNotContain("helper.vb", tree)
         form.Dispose()
     End Sub
 #End Region
