@@ -110,6 +110,8 @@ Public Class CustomMessageBox
 
             ' Show the dialog
             messageBox.ShowDialog()
+            ' Its timer stops with the box, whichever closed it.
+            messageBox.timer.Dispose()
             ' Read before End Using disposes the form.
             Return messageBox.DialogResult
         End Using

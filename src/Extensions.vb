@@ -25,9 +25,9 @@ Public Class Extensions
 
         Dim doc As XDocument = XDocument.Load(IO.Path.Combine(GetPath(PathType.Settings), "ProjectExtensions.pfpx"))
         For Each projectElement In doc.Descendants("Project")
-            ' A missing child element gives Nothing here.
-            Dim projectType As String = projectElement.Elements("ProjectType").Value
-            Dim extensions As String = projectElement.Elements("FileExtensions").Value
+            ' A missing child element gives an empty cell, so filtering and Enter read text.
+            Dim projectType As String = If(projectElement.Elements("ProjectType").Value, "")
+            Dim extensions As String = If(projectElement.Elements("FileExtensions").Value, "")
             DataGridView1.Rows.Add(projectType, extensions)
         Next
         DataGridView1.Sort(DataGridView1.Columns("ProjectTypeColumn"), System.ComponentModel.ListSortDirection.Ascending)

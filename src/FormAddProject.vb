@@ -257,8 +257,12 @@ Public Class FormAddProject
         Next
         ' Delete all subfolders recursively
         For Each dir As IO.DirectoryInfo In di.GetDirectories("*", IO.SearchOption.TopDirectoryOnly)
-            ' Only the top-level folder's attributes are reset before the recursive delete.
+            ' The folder's and every nested file's attributes are reset before the recursive
+            ' delete, since a read-only file anywhere below would stop it.
             dir.Attributes = IO.FileAttributes.Normal
+            For Each nested As IO.FileInfo In dir.GetFiles("*", IO.SearchOption.AllDirectories)
+                nested.Attributes = IO.FileAttributes.Normal
+            Next
             dir.Delete(True)
         Next
     End Sub

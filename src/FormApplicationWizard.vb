@@ -558,8 +558,7 @@ Public Class FormApplicationWizard
                 Exit Sub
             End If
             ' Creates projectBasePath itself if it is missing. The success message below is shown
-            ' even when individual items were skipped or failed, since those are only written to
-            ' the console.
+            ' even when items with unusable names were skipped; a failed write goes to the Catch.
             CreateStructureAndCodeFromXml(rootElement, projectBasePath)
 
             CustomMessageBox.ShowMessage(
@@ -616,9 +615,8 @@ Public Class FormApplicationWizard
 
     ''' <summary>
     ''' Walks the XML recursively and mirrors it on disk under currentPath. Each child is handled in
-    ''' its own Try, so a failed item is logged and its siblings still get created. A Folder whose
-    ''' CreateDirectory throws skips its whole subtree. Elements other than Folder or File are
-    ''' path-checked but create nothing.
+    ''' its own Try, so a failed item is logged and passed on to the caller, which reports it.
+    ''' Elements other than Folder or File are path-checked but create nothing.
     ''' </summary>
     Private Sub CreateStructureAndCodeFromXml(parentElement As XElement, currentPath As String)
         ' Ensure the current directory exists
@@ -675,10 +673,13 @@ Public Class FormApplicationWizard
                 End If
             Catch ioEx As System.IO.IOException
                 Console.WriteLine($"IO Error creating '{fullPath}': {ioEx.Message}")
+                Throw ' The caller reports the failure instead of success.
             Catch securityEx As System.Security.SecurityException
                 Console.WriteLine($"Security Error creating '{fullPath}': {securityEx.Message}")
+                Throw
             Catch ex As Exception
                 Console.WriteLine($"General Error creating '{fullPath}': {ex.Message}")
+                Throw
             End Try
         Next
     End Sub
@@ -770,18 +771,20 @@ Public Class FormApplicationWizard
 
     ''' <summary>
     ''' Alternates the button every 500 ms. The first tick shows the green attention state and the
-    ''' next restores the normal state.
+    ''' next restores the normal state. Six ticks make three blinks; the timer then stops with the
+    ''' button in its normal state.
     ''' </summary>
     Private Sub BlinkButtonBorder(button As Button)
         ' Set up a timer to alternate between the attention state and the normal state
         Dim blinkTimer As New Timer() With {.Interval = 500} ' Blink interval in milliseconds
 
         Dim shouldPaintAttention As Boolean = False ' The first tick switches to the attention state
+        Dim blinkCount As Integer = 0
 
         ' Store original properties needed to revert
         Dim originalFlatStyle As FlatStyle = button.FlatStyle
-        ' The lambda captures these values, so "normal" means the style and color the button had
-        ' when blinking began.
+        ' The color is read again at each attention tick, so "normal" is the color the page gave
+        ' the button, such as Complete's green.
         Dim originalBackColor As Color = button.BackColor
 
         ' Add the event handler as a Lambda
@@ -793,6 +796,7 @@ Public Class FormApplicationWizard
                                         ' is Flat, which is why the style is switched here and
                                         ' restored in the Else.
                                         If shouldPaintAttention Then
+                                            originalBackColor = button.BackColor
                                             ' Paint the attention state (green border and light green background)
                                             button.FlatStyle = System.Windows.Forms.FlatStyle.Flat ' Ensure border color is visible/settable
                                             button.BackColor = Color.LightGreen ' A bright, attention-grabbing background
@@ -805,6 +809,8 @@ Public Class FormApplicationWizard
                                             button.FlatAppearance.BorderSize = 1 ' Revert to default/small border size
                                             button.FlatAppearance.BorderColor = Color.Black
                                         End If
+                                        blinkCount += 1
+                                        If blinkCount >= 6 Then blinkTimer.Dispose()
                                     End Sub
 
         blinkTimer.Start()

@@ -139,6 +139,8 @@ Public Class FormDependencySelector
             _originalDependencies = newDependencies
         End If
         If _extensionCheckboxes IsNot Nothing Then
+            ' The old boxes are disposed, which also takes them out of the panel.
+            _extensionCheckboxes.ForEach(Sub(cb) cb.Dispose())
             _extensionCheckboxes.Clear()
         End If
         ' The filter boxes are rebuilt for the new result. Item ticks survive only for paths found
@@ -274,7 +276,9 @@ Public Class FormDependencySelector
                 ' This is the path from the source file to the candidate, e.g. "../lib/a.js".
                 ' Unescaping turns "%20" back into a space so it can match the text as written.
                 Dim relativePath As String = Uri.UnescapeDataString(selectedFileUri.MakeRelativeUri(depFileUri).ToString())
-                Dim relPattern As String = Regex.Escape(relativePath).Replace("\/", "[\\/]")
+                ' Either separator matches, and like the name the path must not run on into a
+                ' longer word on either side.
+                Dim relPattern As String = "(?<!\w)" & Regex.Escape(relativePath).Replace("/", "[\\/]") & "(?!\w)"
                 Dim relMatch As Match = Regex.Match(fileContent, relPattern, RegexOptions.IgnoreCase)
                 If relMatch.Success Then
                     minIndex = Math.Min(minIndex, relMatch.Index)

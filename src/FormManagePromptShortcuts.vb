@@ -84,7 +84,8 @@ Public Class FormManagePromptShortcuts
     ' Save shortcuts to XML
     Private Sub SaveShortcuts()
         Dim settingsFilePath As String = System.IO.Path.Combine(Utils.GetPath(Utils.PathType.Settings), "PromptShortcuts.pfpx")
-        Dim doc As XDocument = XDocument.Load(settingsFilePath)
+        ' A missing file is started afresh, as the dialog opened with an empty list.
+        Dim doc As XDocument = If(File.Exists(settingsFilePath), XDocument.Load(settingsFilePath), New XDocument(New XElement("Prompts", New XElement("Shortcuts"))))
         Dim shortcutsElement As XElement = doc.Elements("Prompts").Elements("Shortcuts").FirstOrDefault()
 
         If shortcutsElement IsNot Nothing Then
@@ -148,9 +149,8 @@ Public Class FormManagePromptShortcuts
         If lstPromptShortcuts.SelectedItem IsNot Nothing Then
             Dim selectedShortcut As String = lstPromptShortcuts.SelectedItem.ToString()
             If CustomMessageBox.ShowMessage("Are you sure you want to delete the prompt shortcut?", "Confirm Delete", False, 0, CustomMessageBox.MessageType.Warning) = DialogResult.OK Then
-                ' List.Remove deletes the first entry with equal text, so with duplicate shortcuts
-                ' the earliest copy goes.
-                ShortcutList.Remove(selectedShortcut)
+                ' Removed by position, so with duplicate shortcuts the selected copy goes.
+                ShortcutList.RemoveAt(lstPromptShortcuts.SelectedIndex)
                 RefreshShortcutList()
                 DisableControls() ' Disable controls after deletion
                 SaveShortcuts()

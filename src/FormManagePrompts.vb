@@ -178,7 +178,8 @@ Public Class FormManagePrompts
                 ' Titles are unique, so this removes at most one prompt.
                 PromptList.RemoveAll(Function(p) p.Title = selectedPromptTitle)
                 RefreshPromptList()
-                DisableControls()
+                ' The project or Universal stays chosen, so its list controls stay usable.
+                EnableControls(ENUM_ENABLE_CONTROLS.LIST_CONTROLS_ONLY)
                 SavePrompts()
             End If
         End If

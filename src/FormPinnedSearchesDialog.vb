@@ -109,7 +109,7 @@ Public Class FormPinnedSearchesDialog
         ' Clicks below the last item return -1.
         If itemIndex <> -1 Then
             Dim itemRect As Rectangle = lstSearches.GetItemRectangle(itemIndex)
-            Dim deleteButtonRect As New Rectangle(itemRect.Right - DELETE_BUTTON_WIDTH - DELETE_BUTTON_MARGIN, itemRect.Top, DELETE_BUTTON_WIDTH, itemRect.Height)
+            Dim deleteButtonRect As New Rectangle(itemRect.Right - DELETE_BUTTON_WIDTH, itemRect.Top, DELETE_BUTTON_WIDTH, itemRect.Height)
 
             If deleteButtonRect.Contains(e.Location) Then
                 Dim search As PinnedSearch = TryCast(lstSearches.Items(itemIndex), PinnedSearch)
@@ -141,10 +141,10 @@ Public Class FormPinnedSearchesDialog
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
         Else
-            ' A corrupted placeholder passes this check too, returning only its Name with the
-            ' other fields at defaults.
+            ' A corrupted placeholder has no search text (a stored search has at least an empty
+            ' one), so it cancels too.
             Dim search As PinnedSearch = TryCast(lstSearches.SelectedItem, PinnedSearch)
-            If search Is Nothing Then
+            If search Is Nothing OrElse search.SearchText Is Nothing Then
                 ' Selected item is not a valid search, cancel the dialog
                 Me.DialogResult = DialogResult.Cancel
                 Me.Close()

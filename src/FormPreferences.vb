@@ -269,9 +269,9 @@ Public Class FormPreferences
             ' This ends the header or path line before the closing separator.
             sb.AppendLine()
             sb.AppendLine("-----------------------------------")
-        ElseIf chkIncludePathInHeader.Checked Then
-            ' Without separators, this still ends the path line so the sample content starts on
-            ' its own line.
+        Else
+            ' Without separators, this still ends the header or path line so the sample content
+            ' starts on its own line.
             sb.AppendLine()
         End If
 
@@ -308,7 +308,7 @@ Public Class FormPreferences
         End If
 
         ' shortcut key modifier
-        If chkEnableTrayShortcut.Checked AndAlso ((Not chkModCtrl.Checked) And (Not chkModAlt.Checked) And (Not chkModShift.Checked)) Then
+        If chkCollapseToTray.Checked AndAlso chkEnableTrayShortcut.Checked AndAlso ((Not chkModCtrl.Checked) And (Not chkModAlt.Checked) And (Not chkModShift.Checked)) Then
             Dim noModifierMessageBoxResult As DialogResult = CustomMessageBox.ShowMessage(
                 "You must select at least one modifier key (Ctrl, Alt, or Shift) for the shortcut.",
                 "Modifier Required",

@@ -143,8 +143,9 @@ Public Class FormPromptList
         btnSearch.Enabled = historyModeActive
         btnPinSelected.Enabled = False
         btnDeleteSelected.Enabled = False
-        ' Hide the search box.
+        ' Hide the search box and drop its text, so no hidden search filters the history.
         txtSearchHistory.Visible = False
+        txtSearchHistory.Clear()
 
         ' Clear the prompt list and preview text.
         lstPrompts.Items.Clear()
@@ -347,8 +348,8 @@ Public Class FormPromptList
     ' SHARED PROMPT LIST EVENT HANDLERS
     '=========================================================================
     Private Sub lstPrompts_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstPrompts.SelectedIndexChanged
-        ' Enable pin functionality when an item is selected in history mode
-        btnPinSelected.Enabled = rbPromptHistory.Checked AndAlso lstPrompts.SelectedItem IsNot Nothing
+        ' Enable pin functionality when an item is selected in history mode, outside edit mode
+        btnPinSelected.Enabled = rbPromptHistory.Checked AndAlso Not chkEditMode.Checked AndAlso lstPrompts.SelectedItem IsNot Nothing
         If lstPrompts.SelectedItem Is Nothing Then
             txtPromptPreview.Clear()
             Return

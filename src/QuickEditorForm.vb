@@ -257,6 +257,8 @@ Public Class QuickEditorForm
                 SaveChanges()
                 If isTextChanged Then ' Check if save failed
                     e.Cancel = True
+                    ' The form stays open, so its filter goes back in.
+                    Application.AddMessageFilter(Me)
                 End If
             End If
         End If

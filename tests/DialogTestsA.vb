@@ -135,6 +135,9 @@ Public Class DialogTestsA
                                                 Clipboard.SetText("Sure!" & vbLf & "<ProjectScaffold><Folder name=""app""><File name=""main.py""><![CDATA[print('hi')]]></File></Folder>" &
                                                                   "<File name=""README.md"">Notes</File></ProjectScaffold>")
                                                 wizard.btnNextStep.PerformClick()
+                                                ' Complete blinks three times and keeps its own colour.
+                                                Pump(3300)
+                                                Assert.Equal(Color.FromArgb(192, 255, 192), wizard.btnNextStep.BackColor)
                                                 DismissMessages() ' Success
                                                 wizard.btnNextStep.PerformClick() ' Complete
                                             End Sub)

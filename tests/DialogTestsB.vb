@@ -131,7 +131,8 @@ Public Class DialogTestsB
     <Fact>
     Public Sub FileContextMenuSelectsDependenciesAndExcludes()
         Dim folder As String = MakeProjectFolder()
-        File.WriteAllText(Path.Combine(folder, "src", "main.vb"), "' see readme.md" & vbLf & "' import ""helper.vb""" & vbLf)
+        File.WriteAllText(Path.Combine(folder, "src", "main.vb"), "' see readme.md and data.vb" & vbLf & "' import ""helper.vb""" & vbLf)
+        File.WriteAllText(Path.Combine(folder, "src", "a.vb"), "' a.vb, found only inside data.vb")
         Dim form As FormMain = OpenProject(folder)
         Dim method1Count, method2Count As Integer
         WhenShown(Of FormDependencySelector)(Sub(d)
@@ -240,6 +241,11 @@ Public Class DialogTestsB
                                          seen.Add(list.lstPrompts.Items.Count & " " & list.txtPromptPreview.Text)
                                          list.btnPinSelected.PerformClick()
                                          list.btnSearch.PerformClick()
+                                         ' A search left typed is dropped when the mode changes.
+                                         list.btnSearch.PerformClick()
+                                         list.txtSearchHistory.Text = "pinned"
+                                         list.rbSavedPreprompts.Checked = True
+                                         list.rbPromptHistory.Checked = True
                                          list.btnEditMode.PerformClick()
                                          ClickRow(list.lstPrompts, 1, 10)
                                          WhenShown(Of CustomMessageBox)(Sub(box) box.btnOK.PerformClick())
@@ -351,6 +357,26 @@ Public Class DialogTestsB
         Assert.Equal({"Prompt Shortcut 1: three", "Prompt Shortcut 2: uno"}, shortcutItems().Select(Function(i) i.Text))
         shortcutItems()(1).PerformClick()
         Assert.Equal(Environment.NewLine & "uno", form.txtPrompt.Text)
+
+        ' With the file gone the dialog says so, opens empty and saves a new file.
+        File.Delete(Path.Combine(SettingsFolder, "PromptShortcuts.pfpx"))
+        Dim notFound As New Timer() With {.Interval = 50}
+        AddHandler notFound.Tick, Sub()
+                                      Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+                                      If box Is Nothing Then Return
+                                      notFound.Dispose()
+                                      box.Close()
+                                      WhenShown(Of FormManagePromptShortcuts)(Sub(manage)
+                                                                                  manage.btnAddPrompt.PerformClick()
+                                                                                  manage.txtPromptContent.Text = "fresh"
+                                                                                  DismissMessages()
+                                                                                  manage.btnSavePrompt.PerformClick()
+                                                                                  manage.Close()
+                                                                              End Sub)
+                                  End Sub
+        notFound.Start()
+        form.ToolStripMenuItem6.PerformClick()
+        Assert.Equal({"fresh"}, XDocument.Load(Path.Combine(SettingsFolder, "PromptShortcuts.pfpx")).Descendants("Shortcuts").Elements().Select(Function(p) p.Value))
         form.Dispose()
     End Sub
 End Class
