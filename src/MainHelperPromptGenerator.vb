@@ -144,8 +144,9 @@ Public Class MainHelperPromptGenerator
                     displayPath = selectedFile.DirectoryName
                     ' This replaces the root prefix. For example, root C:\Proj and folder
                     ' C:\Proj\src give "<Project Root>\src". A file in the root itself gives
-                    ' "<Project Root>". Folders outside the root keep their full path.
-                    If displayPath.StartsWith(projectRoot) Then displayPath = "<Project Root>" & displayPath.Substring(projectRoot.Length)
+                    ' "<Project Root>". Folders outside the root, such as C:\Project2, keep their full
+                    ' path.
+                    If displayPath = projectRoot OrElse displayPath.StartsWith(projectRoot & Path.DirectorySeparatorChar) Then displayPath = "<Project Root>" & displayPath.Substring(projectRoot.Length)
                     consolidatedText.Append("Path: " & displayPath)
                 Else
                     consolidatedText.Append("Path: " & selectedFile.DirectoryName)
@@ -156,9 +157,9 @@ Public Class MainHelperPromptGenerator
                 consolidatedText.AppendLine()
                 consolidatedText.AppendLine("-----------------------------------")
             End If
-            If Not My.Settings.IncludeProjectTree AndAlso
-               Not My.Settings.IncludeSeparatorLines AndAlso
-               Not My.Settings.IncludePathInHeader Then consolidatedText.AppendLine()
+            ' Without separators, this ends the header or path line so the content starts on its
+            ' own line.
+            If Not My.Settings.IncludeSeparatorLines Then consolidatedText.AppendLine()
 
             consolidatedText.AppendLine(fileContent)
             consolidatedText.AppendLine()
@@ -460,7 +461,7 @@ Public Class MainHelperPromptGenerator
 
     Public Function MinifyText(text As String) As String
         Dim result = Regex.Replace(text,
-                                   "//.*|/\*[\s\S]*?\*/", "")
+                                   "(?<!:)//.*|/\*[\s\S]*?\*/", "")
         result = Regex.Replace(result, "\s+", " ")
         ' After collapsing, any space left around a semicolon is removed.
         result = Regex.Replace(result, "\s*;\s*", ";")

@@ -89,7 +89,7 @@ Friend Class FlatMenuRenderer
         Dim borderColor As Color = If(TypeOf e.ToolStrip Is ToolStripDropDown, _tbl.SubMenuBorderColour, _tbl.BorderColour)
         Using pen As Pen = New Pen(borderColor)
             With e.Graphics
-                Using path As System.Drawing.Drawing2D.GraphicsPath = RoundedRect(New Rectangle(Point.Empty, e.ToolStrip.Size), 4)
+                Using path As System.Drawing.Drawing2D.GraphicsPath = RoundedRect(New Rectangle(0, 0, e.ToolStrip.Width - 1, e.ToolStrip.Height - 1), 4)
                     .DrawPath(pen, path)
                 End Using
             End With
@@ -176,18 +176,11 @@ Public Class FlatRichTextBox
             Catch
             End Try
         End If
-        ' The selection is removed first and the clip is inserted at its old start. The caret
-        ' then goes after the insert. For example, "abcdef" with start 2 and length 2, pasting
-        ' "XY", gives "abXYef" with the caret at 4.
+        ' The clip replaces the selection, keeping the rest of the text, its formatting and the
+        ' undo history. The caret then goes after the insert. For example, "abcdef" with start 2
+        ' and length 2, pasting "XY", gives "abXYef" with the caret at 4.
         If Not String.IsNullOrEmpty(plainText) Then
-            Dim selStart = Me.SelectionStart
-            Dim selLen = Me.SelectionLength
-            If selLen > 0 Then
-                Me.Text = Me.Text.Remove(selStart, selLen)
-            End If
-            Me.Text = Me.Text.Insert(selStart, plainText)
-            Me.SelectionStart = selStart + plainText.Length
-            Me.SelectionLength = 0
+            Me.SelectedText = plainText
         End If
     End Sub
 

@@ -36,6 +36,7 @@ Public Class RoundedTextBox
 
         ' Applying the the path to the control's region
         Me.Region = New Region(path)
+        path.Dispose()
 
         ' The region is rebuilt on every paint, so it follows any resize before the base control
         ' draws.

@@ -188,6 +188,11 @@ Public Class PromptTests
             menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "{{DATETIME}}").PerformClick()
             menu.Close()
             Assert.Equal("a{{PROJECT_NAME}}{{DATETIME}}b", form.txtPrompt.Text)
+            ' Paste puts the caret right after the pasted lines, before "b".
+            Clipboard.SetText("x" & vbCrLf & "y")
+            menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "Paste").PerformClick()
+            Assert.EndsWith("yb", form.txtPrompt.Text)
+            Assert.Equal(form.txtPrompt.Text.Length - 1, form.txtPrompt.SelectionStart)
         Finally
             Settings.ShowDynamicVarsInPrePrompt = False
             form.Dispose()
