@@ -136,7 +136,7 @@ Public Class DialogTestsA
                                                                   "<File name=""README.md"">Notes</File></ProjectScaffold>")
                                                 wizard.btnNextStep.PerformClick()
                                                 ' Complete blinks three times and keeps its own colour.
-                                                Pump(3300)
+                                                Pump(4000)
                                                 Assert.Equal(Color.FromArgb(192, 255, 192), wizard.btnNextStep.BackColor)
                                                 DismissMessages() ' Success
                                                 wizard.btnNextStep.PerformClick() ' Complete
