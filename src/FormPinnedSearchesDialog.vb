@@ -34,7 +34,6 @@ Public Class FormPinnedSearchesDialog
     Public Property SelectedSearch As PinnedSearch
 
     Private Const DELETE_BUTTON_WIDTH As Integer = 25
-    Private Const DELETE_BUTTON_MARGIN As Integer = 2
 
     Private Sub FormPinnedSearchesDialog_Load(sender As Object, e As EventArgs) Handles Me.Load
         CustomTitleBar(Me, TitleBarType.Dialog, False)
