@@ -68,10 +68,10 @@ Public Class Extensions
     End Sub
     Private Sub FilterGrid(filterText As String)
         For Each row As DataGridViewRow In DataGridView1.Rows
-            Dim stringValue As String = row.Cells("ProjectTypeColumn").Value.ToString()
+            Dim projectType As String = row.Cells("ProjectTypeColumn").Value.ToString()
             ' The match is a case-insensitive substring of the project type only. An empty filter
             ' keeps every row visible, because any string contains the empty string.
-            row.Visible = stringValue.IndexOf(filterText, StringComparison.OrdinalIgnoreCase) >= 0
+            row.Visible = projectType.IndexOf(filterText, StringComparison.OrdinalIgnoreCase) >= 0
         Next
     End Sub
     Private Sub DataGridView1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick

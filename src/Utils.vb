@@ -503,7 +503,7 @@ Public Class Utils
     End Sub
 
     Private Shared Sub Utils_TitleBar_MouseDoubleClick(sender As Object, e As MouseEventArgs)
-        Dim form As Form = TryCast(DirectCast(sender, Control).FindForm(), Form)
+        Dim form As Form = DirectCast(sender, Control).FindForm()
         ' Dialog bars ignore double-clicks before the button is even checked.
         If form Is Nothing OrElse Not titleBarStates.ContainsKey(form) Then Return
 
@@ -1444,8 +1444,7 @@ Public Class Utils
     ''' </summary>
     Public Shared Sub ApplyCustomFont(control As Control)
         If privateFonts.Families.Length > 0 Then
-            Dim size As Single = control.Font.Size
-            Dim customFont As New Font(privateFonts.Families(0), size)
+            Dim customFont As New Font(privateFonts.Families(0), control.Font.Size)
             control.Font = customFont
 
             ' If the control is a RichTextBox, set the font for all existing text
