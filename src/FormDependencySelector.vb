@@ -340,8 +340,8 @@ Public Class FormDependencySelector
             ' trigger to 800 after it, clipped to the text. For a trigger at 100 in a
             ' 5000-character file, the window is 52 to 900, which is 848 characters. Windows of
             ' nearby triggers overlap, so the same path can be found several times.
-            Dim length As Integer = Math.Min(fileContent.Length, m.Index + 800)
-            Dim window As String = fileContent.Substring(start, length - start)
+            Dim windowEnd As Integer = Math.Min(fileContent.Length, m.Index + 800)
+            Dim window As String = fileContent.Substring(start, windowEnd - start)
             Dim preferExt As String() = InferPreferredExtensions(m.Value)
             Dim pathMatches As MatchCollection = pathLiteralRegex.Matches(window)
             For Each pm As Match In pathMatches

@@ -147,7 +147,6 @@ Public Class FormManagePromptShortcuts
     Private Sub btnDeletePrompt_Click(sender As Object, e As EventArgs) Handles btnDeletePrompt.Click
 
         If lstPromptShortcuts.SelectedItem IsNot Nothing Then
-            Dim selectedShortcut As String = lstPromptShortcuts.SelectedItem.ToString()
             If CustomMessageBox.ShowMessage("Are you sure you want to delete the prompt shortcut?", "Confirm Delete", False, 0, CustomMessageBox.MessageType.Warning) = DialogResult.OK Then
                 ' Removed by position, so with duplicate shortcuts the selected copy goes.
                 ShortcutList.RemoveAt(lstPromptShortcuts.SelectedIndex)

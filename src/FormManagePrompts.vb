@@ -63,7 +63,7 @@ Public Class FormManagePrompts
         End If
 
         Dim projectSettings As XDocument = XDocument.Load(projectSettingsPath)
-        ProjectTypes = projectSettings.<ProjectSettings>.<ProjectType>.Select(Function(pt) CStr(pt.@name)).ToList()
+        ProjectTypes = projectSettings.<ProjectSettings>.<ProjectType>.Select(Function(pt) pt.@name).ToList()
     End Sub
 
     Private Sub LoadPrompts()
@@ -81,9 +81,9 @@ Public Class FormManagePrompts
         PromptList.Clear()
         For Each p As XElement In prompts
             Dim prompt As New Prompt() With {
-                .ProjectType = CStr(p.@ProjectType),
-                .Title = CStr(p.<Title>.Value),
-                .Description = CStr(p.<Description>.Value)
+                .ProjectType = p.@ProjectType,
+                .Title = p.<Title>.Value,
+                .Description = p.<Description>.Value
             }
             PromptList.Add(prompt)
         Next
@@ -281,8 +281,8 @@ Public Class FormManagePrompts
         promptsDoc.Save(promptsListPath)
     End Sub
 
-    Private Sub EnableControls(Optional ByVal ENABLE_CONTROLS As ENUM_ENABLE_CONTROLS = ENUM_ENABLE_CONTROLS.ALL)
-        Select Case ENABLE_CONTROLS
+    Private Sub EnableControls(Optional ByVal scope As ENUM_ENABLE_CONTROLS = ENUM_ENABLE_CONTROLS.ALL)
+        Select Case scope
             Case ENUM_ENABLE_CONTROLS.ALL
                 btnAddPrompt.Enabled = True
                 btnDeletePrompt.Enabled = True

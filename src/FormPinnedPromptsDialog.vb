@@ -70,7 +70,7 @@ Public Class FormPinnedPromptsDialog
             Dim text As String = TryCast(lstPrompts.Items(e.Index), String)
             If text IsNot Nothing Then
                 ' Truncate text if needed - adjusted for preview state
-                Dim maxTextLength As Integer = If(chkShowPreview.Checked, UNPIN_BUTTON_WIDTH, 55)
+                Dim maxTextLength As Integer = If(chkShowPreview.Checked, 25, 55)
                 ' Line breaks become spaces so a multi-line prompt stays on its single
                 ' fixed-height row.
                 Dim truncatedText As String = text.Replace(vbCr, " ").Replace(vbLf, " ")

@@ -152,8 +152,7 @@ Public Class FormPreferences
         chkEnableTrayShortcut.Enabled = chkCollapseToTray.Checked
 
         ' grpShortcutKey is enabled ONLY if ChkEnable is checked
-        Dim enableShortcutGroup As Boolean = (chkCollapseToTray.Checked AndAlso chkEnableTrayShortcut.Checked)
-        grpShortcutKey.Enabled = enableShortcutGroup
+        grpShortcutKey.Enabled = chkCollapseToTray.Checked AndAlso chkEnableTrayShortcut.Checked
     End Sub
 
     Private Sub ChkOpenWithExternalEditor_CheckedChanged(sender As Object, e As EventArgs)
@@ -309,7 +308,7 @@ Public Class FormPreferences
 
         ' shortcut key modifier
         If chkCollapseToTray.Checked AndAlso chkEnableTrayShortcut.Checked AndAlso ((Not chkModCtrl.Checked) And (Not chkModAlt.Checked) And (Not chkModShift.Checked)) Then
-            Dim noModifierMessageBoxResult As DialogResult = CustomMessageBox.ShowMessage(
+            CustomMessageBox.ShowMessage(
                 "You must select at least one modifier key (Ctrl, Alt, or Shift) for the shortcut.",
                 "Modifier Required",
                 True,

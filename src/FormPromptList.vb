@@ -10,7 +10,7 @@ Public Class FormPromptList
         ''' <summary>
         ''' Lives only in memory here. Reloading history recreates items with it False.
         ''' </summary>
-        Public Property IsChecked As Boolean = False ' New property for edit mode
+        Public Property IsChecked As Boolean = False
     End Class
 
     '=========================================================================
@@ -71,7 +71,7 @@ Public Class FormPromptList
     ' FORM LOAD
     '=========================================================================
     Private Sub FormPromptList_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' CHANGED: Delay the layout adjustments until after the form is loaded.
+        ' Delay the layout adjustments until after the form is loaded.
 
         Utils.CustomTitleBar(Me, Utils.TitleBarType.Dialog, False)
         Utils.LoadCustomFont()
@@ -125,7 +125,7 @@ Public Class FormPromptList
     ''' early event from acting.
     ''' </summary>
     Private Sub HandleModeChange()
-        ' ADDED: Ensure layout logic runs only after it's initialized and in response to actual changes.
+        ' Ensure layout logic runs only after it's initialized and in response to actual changes.
         If Not layoutInitialized Then Return
 
         Dim historyModeActive = rbPromptHistory.Checked
@@ -182,7 +182,7 @@ Public Class FormPromptList
     End Sub
 
     '=========================================================================
-    ' SAVED PRE-PROMPT SECTION (ORIGINAL CODE, with updates for title parsing)
+    ' SAVED PRE-PROMPT SECTION
     '=========================================================================
     Private Sub LoadPromptsFromXml()
         Try
@@ -225,7 +225,7 @@ Public Class FormPromptList
                                })
             Next
 
-            ' NEW Parse category names from prompt titles based on the " - " separator.
+            ' Parse category names from prompt titles based on the " - " separator.
             Dim categorySet As New HashSet(Of String)()
             For Each prompt In allPrompts
                 Dim separatorIndex = prompt.Title.IndexOf(" - ")
@@ -597,7 +597,7 @@ Public Class FormPromptList
                                                            itemRect.Top + (itemRect.Height - CHECKBOX_SIZE) \ 2,
                                                            CHECKBOX_SIZE, CHECKBOX_SIZE)
                         If checkBoxRect.Contains(e.Location) Then
-                            ' Shift‐click support: if Keyboard.Modifiers contains Shift…
+                            ' Shift‐click support: if Control.ModifierKeys contains Shift…
                             If Control.ModifierKeys = Keys.Shift AndAlso _lastCheckedIndex <> -1 AndAlso _lastCheckedIndex < lstPrompts.Items.Count Then
                                 Dim newState As Boolean = Not historyItem.IsChecked
                                 Dim startIndex As Integer = Math.Min(index, _lastCheckedIndex)
@@ -689,7 +689,7 @@ Public Class FormPromptList
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
         ' Left padding for mode‐aware layout
-        Dim leftPadding As Integer = e.Bounds.Left + 4
+        Dim leftPadding As Integer = e.Bounds.Left + CHECKBOX_MARGIN
 
         ' Draw checkbox if in Edit Mode
         If chkEditMode.Checked Then
