@@ -7,7 +7,7 @@ Public Class FormApplicationWizard
 
     ' Private variables to store information passed from the calling form
     Private currentProjectName As String
-    Private projectBasePath As String ' Added to store the base path
+    Private projectBasePath As String ' The project's base path
 
     ' Variables to store initial information pre-filled from the calling form
     Private wizardInitialProjectName As String
@@ -38,7 +38,7 @@ Public Class FormApplicationWizard
 
 
     End Sub
-    Private Sub FrmCreateProjectScaffolding_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormApplicationWizard_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Only a folder that exists and has at least one entry triggers the warning. A missing or
         ' empty folder goes straight to setup.
         If Directory.Exists(projectBasePath) AndAlso Directory.EnumerateFileSystemEntries(projectBasePath).Any() Then
@@ -149,7 +149,7 @@ Public Class FormApplicationWizard
 
         ' Set up a timer to toggle the label's visibility
         promptReadyBlinkTimer = New Timer()
-        promptReadyBlinkTimer.Interval = 300 ' Slightly faster blink
+        promptReadyBlinkTimer.Interval = 300 ' Blink interval in milliseconds
 
         Dim blinkCount As Integer = 0
         Dim shouldBeVisible As Boolean = True ' Start visible; the first tick hides the text
@@ -185,11 +185,11 @@ Public Class FormApplicationWizard
 
         ' Enable/disable navigation buttons based on the current page
         ' The Back button is only available after the first step; Next is always enabled
-        btnPreviousStep.Enabled = currentPageIndex > 0
+        btnPreviousStep.Enabled = currentPageIndex > STEP_DESCRIBE
         btnNextStep.Enabled = True ' Always enabled
 
         ' Handle the final 'Complete' step button state and appearance
-        If currentPageIndex = 4 Then ' Final Step
+        If currentPageIndex = STEP_LLMOUTPUT Then ' Final Step
             btnNextStep.Text = "Complete"
             btnNextStep.BackColor = Color.FromArgb(192, 255, 192) ' Light green background
         Else
@@ -198,11 +198,11 @@ Public Class FormApplicationWizard
         End If
 
         ' Handle specific controls based on the current page (in case they need to be active based on previous selection)
-        If currentPageIndex = 1 Then ' App Type Step
+        If currentPageIndex = STEP_APPTYPE Then ' App Type Step
             ' Enable/Disable cmbOtherAppType based on rbOtherAppType selection in Step 2
             cmbOtherAppType.Enabled = rbOtherAppType.Checked
         End If
-        If currentPageIndex = 2 Then
+        If currentPageIndex = STEP_OPTIONS Then
             ' Enable/Disable the option-related comboboxes
             cmbPackageManager.Enabled = chkInitializePackageManager.Checked
             cmbCustomInstructions.Enabled = chkCustomInstructions.Checked
@@ -220,7 +220,7 @@ Public Class FormApplicationWizard
         Dim currentPageIndex As Integer = WizardPages.SelectedIndex
 
         ' Validation Checks (before proceeding)
-        If currentPageIndex = 0 Then
+        If currentPageIndex = STEP_DESCRIBE Then
             If String.IsNullOrWhiteSpace(txtAppDescription.Text) Then
                 CustomMessageBox.ShowMessage("Please describe the application before proceeding.",
                                "Input Required", True,
@@ -228,7 +228,7 @@ Public Class FormApplicationWizard
                                CustomMessageBox.MessageType.Warning)
                 Exit Sub
             End If
-        ElseIf currentPageIndex = 1 Then
+        ElseIf currentPageIndex = STEP_APPTYPE Then
             If rbOtherAppType.Checked AndAlso String.IsNullOrWhiteSpace(cmbOtherAppType.Text) Then
                 CustomMessageBox.ShowMessage("Please specify the 'Other' application type or select a different option.",
                                "Input Required", True,
@@ -239,10 +239,10 @@ Public Class FormApplicationWizard
             ' --- Save settings when clicking Next from Step 2 ---
             SaveApplicationTypeSettings()
             ' --- End Save Settings ---
-        ElseIf currentPageIndex = 2 Then
+        ElseIf currentPageIndex = STEP_OPTIONS Then
             ' Generate the full prompt *before* moving to Step 4
             GenerateFullPromptForLLM() ' This calls HandleCustomInstructionSaving internally
-        ElseIf currentPageIndex = 3 Then ' Validation when clicking Next *from* Step 4 (LLM Prompt)
+        ElseIf currentPageIndex = STEP_LLMPROMPT Then ' Validation when clicking Next *from* Step 4 (LLM Prompt)
 
             ' Check if user has copied anything yet
             If Clipboard.ContainsText Then
@@ -278,7 +278,7 @@ Public Class FormApplicationWizard
             ' UpdateWizardControls, so the call below runs a second time.
             WizardPages.SelectedIndex += 1
             UpdateWizardControls() ' Update controls for the new page
-        ElseIf currentPageIndex = 4 Then   ' If on the last page, handle completion
+        ElseIf currentPageIndex = STEP_LLMOUTPUT Then   ' If on the last page, handle completion
             ' Reached only on the last page (TabCount - 1 = 4). On success the dialog closes with
             ' OK; on failure it stays open so the XML can be corrected.
             HandleGenerateProjectScaffoldAndCode()
@@ -288,7 +288,7 @@ Public Class FormApplicationWizard
     Private Sub btnPreviousStep_Click(sender As Object, e As EventArgs) Handles btnPreviousStep.Click
         Dim currentPageIndex As Integer = WizardPages.SelectedIndex
         ' Handle navigation for previous steps
-        If currentPageIndex > 0 Then
+        If currentPageIndex > STEP_DESCRIBE Then
             WizardPages.SelectedIndex -= 1
             UpdateWizardControls() ' Update controls for the new page
         End If
@@ -701,7 +701,7 @@ Public Class FormApplicationWizard
         ' This is called when the user clicks a tab header, or when we select a page programmatically.
         UpdateWizardControls() ' Update button states
         ' On the LLM Output step, paste the clipboard text if the textbox is still empty
-        If WizardPages.SelectedIndex = 4 Then
+        If WizardPages.SelectedIndex = STEP_LLMOUTPUT Then
             ' Auto-paste fills only an empty box. A newer LLM answer must be pasted with the
             ' button or by hand, otherwise the earlier text is used.
             If Clipboard.ContainsText AndAlso String.IsNullOrWhiteSpace(txtGeneratedXML.Text) Then
@@ -713,7 +713,7 @@ Public Class FormApplicationWizard
     ' --- Radio Button Changes Handling ---
     Private Sub rbOtherAppType_CheckedChanged(sender As Object, e As EventArgs) Handles rbOtherAppType.CheckedChanged
         ' Only react while the App Type step is shown
-        If WizardPages.SelectedIndex = 1 Then
+        If WizardPages.SelectedIndex = STEP_APPTYPE Then
             ' Ignored on other pages. On reaching page 1, UpdateWizardControls sets the enabled
             ' state instead.
             cmbOtherAppType.Enabled = rbOtherAppType.Checked
@@ -841,10 +841,10 @@ Public Class FormApplicationWizard
                 Dim xDoc As XDocument = XDocument.Load(settingsPath)
 
                 ' Load last selected type
-                Dim lastTypeElement As String = xDoc.Root.Element("LastSelectedType")?.Value
+                Dim lastSelectedType As String = xDoc.Root.Element("LastSelectedType")?.Value
                 ' The saved type is chosen first. The dropdown items cleared below are the ones
                 ' that will list it.
-                Select Case lastTypeElement
+                Select Case lastSelectedType
                     Case "HTML/CSS/JavaScript"
                         rbHtmlCssJs.Checked = True
                     Case "Python Project"
@@ -856,10 +856,10 @@ Public Class FormApplicationWizard
                     Case Else
                         ' If the last selected type is not one of the known ones,
                         ' assume it was a custom "Other" type.
-                        If Not String.IsNullOrEmpty(lastTypeElement) Then
+                        If Not String.IsNullOrEmpty(lastSelectedType) Then
                             rbOtherAppType.Checked = True
                             ' Set the text of the combo box to the saved custom type
-                            cmbOtherAppType.Text = lastTypeElement
+                            cmbOtherAppType.Text = lastSelectedType
                         Else
                             ' If no last selected type, default to Web HTML/CSS/JS
                             rbHtmlCssJs.Checked = True

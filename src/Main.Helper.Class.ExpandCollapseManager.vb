@@ -59,8 +59,8 @@ Public Class MainHelperProjectTreeManager
         If data.IsDirectory Then
             newUiNode.Tag = New IO.DirectoryInfo(data.FullPath)
             If My.Settings.UseFileIcons Then
-                newUiNode.ImageIndex = 0 ' folder icon
-                newUiNode.SelectedImageIndex = 0
+                newUiNode.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX ' folder icon
+                newUiNode.SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
             End If
         Else
             newUiNode.Tag = New IO.FileInfo(data.FullPath)
@@ -105,7 +105,7 @@ Public Class MainHelperProjectTreeManager
     End Sub
 
     ''' <summary>
-    ''' Loads one folder's worth of nodes into the tree from the fileprovider.
+    ''' Loads one folder's worth of nodes into the tree from the file system.
     ''' </summary>
     ''' <param name="parent">The parent tree node to populate with the contents of
     ''' its directory.<see cref="TreeNode"/></param>
@@ -126,8 +126,8 @@ Public Class MainHelperProjectTreeManager
             If ShouldIncludeDir(sub_dir) AndAlso FolderHasDisplayableContent(sub_dir) Then
                 Dim dirNode As New TreeNode(sub_dir.Name)
                 dirNode.Tag = sub_dir
-                dirNode.ImageIndex = 0
-                dirNode.SelectedImageIndex = 0
+                dirNode.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
+                dirNode.SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
                 ' Every kept subfolder gets a placeholder. Its children are loaded from disk
                 ' only when it is expanded.
                 AddDummy(dirNode)
@@ -138,8 +138,7 @@ Public Class MainHelperProjectTreeManager
 
         ' ---- Add File Nodes ----
 
-        Dim files As IO.FileInfo() = dirInfo.GetFiles()
-        For Each file As IO.FileInfo In files
+        For Each file As IO.FileInfo In dirInfo.GetFiles()
 
             If IsFileValid(file) = True Then
 
@@ -291,8 +290,7 @@ Public Class MainHelperProjectTreeManager
             ' Files and subfolders are read in separate Try blocks, so an unreadable file list
             ' still lets subfolders be checked. A folder that cannot be read at all counts as
             ' having no content and is hidden.
-            Dim filesInDir = dir.GetFiles()
-            For Each file As System.IO.FileInfo In filesInDir
+            For Each file As System.IO.FileInfo In dir.GetFiles()
                 If IsFileValid(file) = True Then
                     Return True ' Found a valid file, so we can show the folder.
                 End If
@@ -515,7 +513,7 @@ Public Class MainHelperProjectTreeManager
             _mainForm.TreeView1.BeginUpdate() ' Use BeginUpdate for an additional performance boost.
             Try
 
-                ' FIRST: Add all the nodes to the tree ...
+                ' Add all the nodes to the tree ...
                 PopulateTreeViewFromData(treeDataRoot, Nothing, 0) ' show 1 levels deep initially
 
                 If _mainForm.TreeView1.Nodes.Count > 0 Then
@@ -531,11 +529,11 @@ Public Class MainHelperProjectTreeManager
                 _mainForm.TreeView1.EndUpdate() ' This one fast call triggers the update.
             End Try
 
-            ' THIRD: OK, nodes loaded, now we can restore the manual expand/collapse
+            ' Nodes loaded, now we can restore the manual expand/collapse
 
             RestoreExpansionSnapshot()
 
-            ' FOURTH: The new TreeView is built.  Optionally, start the following task ...
+            ' The new TreeView is built.  Optionally, start the following task ...
 
             If My.Settings.EnableQuickLoad = True Then
                 ' Uses the same data tree that was just displayed, so the cache matches what

@@ -9,7 +9,7 @@ Public Class MainHelperPromptGenerator
         _mainForm = mainForm
     End Sub
 
-    ' Now define DynamicVariables as a single map we can iterate (avoiding scattered logic).
+    ' DynamicVariables as a single map we can iterate.
     Public ReadOnly Property DynamicVariables As Dictionary(Of String, Func(Of String))
         Get
             ' A new map is built on each access. The lambdas run only when invoked, so values
@@ -173,24 +173,24 @@ Public Class MainHelperPromptGenerator
         ' line breaks that join prompt and files. The char rate therefore compares against a
         ' slightly different text. For example, 100 + 900 chars that minify to 700 gives
         ' 30.00%.
-        Dim originalTextCharCount As Integer = _mainForm.txtPrompt.Text.Length + originalText.ToString().Length
+        Dim originalTextCharCount As Integer = _mainForm.txtPrompt.Text.Length + originalText.Length
         ' Words are counted from the prompt and files before expansion and compression.
         selectedFilesWordCount = _mainForm.CountWords(False, originalText) + _mainForm.CountWords(False, _mainForm.txtPrompt.Text)
 
-        Dim fullTextBuilder As String = _mainForm.txtPrompt.Text & vbCrLf & vbCrLf & originalText
-        fullTextBuilder = ExpandDynamicVariables(fullTextBuilder)
+        Dim fullText As String = _mainForm.txtPrompt.Text & vbCrLf & vbCrLf & originalText
+        fullText = ExpandDynamicVariables(fullText)
 
         ' Level 2 minifies first and then strips punctuation. Any other level leaves the text
         ' unchanged.
         Select Case FormMain.ActiveCompressionLevel
             Case 1
-                fullTextBuilder = MinifyText(fullTextBuilder)
+                fullText = MinifyText(fullText)
             Case 2
-                fullTextBuilder = MinifyText(fullTextBuilder)
-                fullTextBuilder = ExtremeCompress(fullTextBuilder)
+                fullText = MinifyText(fullText)
+                fullText = ExtremeCompress(fullText)
         End Select
 
-        Dim fullTextBuilderCharCount As Integer = fullTextBuilder.Length
+        Dim fullTextCharCount As Integer = fullText.Length
 
         '-------------------------------------------------------------
         '  Output either to file or clipboard
@@ -212,7 +212,7 @@ Public Class MainHelperPromptGenerator
                     ' The path is remembered only after the user confirms with OK.
                     My.Settings.ConsolidatedPromptFilePath = selectedFilePath
                     My.Settings.Save()
-                    File.WriteAllText(selectedFilePath, fullTextBuilder)
+                    File.WriteAllText(selectedFilePath, fullText)
                     CustomMessageBox.ShowMessage(
                         "Prompt generated, and saved to text file.",
                         "Consolidate Prompt",
@@ -227,8 +227,8 @@ Public Class MainHelperPromptGenerator
                 End If
             End Using
         Else
-            Clipboard.SetText(fullTextBuilder)
-            _mainForm.txtConsolidatedPrompt.Text = fullTextBuilder
+            Clipboard.SetText(fullText)
+            _mainForm.txtConsolidatedPrompt.Text = fullText
             CustomMessageBox.ShowMessage(
                 "Prompt generated, and copied to clipboard.",
                 "Prompt Generated",
@@ -237,21 +237,21 @@ Public Class MainHelperPromptGenerator
                 CustomMessageBox.MessageType.Success)
         End If
 
-        Dim consolidatedTextWordCount As Integer = _mainForm.CountWords(False, fullTextBuilder)
+        Dim consolidatedTextWordCount As Integer = _mainForm.CountWords(False, fullText)
         ' For example, 1000 words before and 800 after gives (1 - 0.8) * 100 = 20.00%. With no
         ' words, the rate is 0 and avoids dividing by zero.
         Dim compressionRate As Double = If(selectedFilesWordCount > 0, (1 - (consolidatedTextWordCount / selectedFilesWordCount)) * 100, 0)
-        Dim compressionRateByChar As Double = If(originalTextCharCount > 0, (1 - (fullTextBuilderCharCount / originalTextCharCount)) * 100, 0)
+        Dim compressionRateByChar As Double = If(originalTextCharCount > 0, (1 - (fullTextCharCount / originalTextCharCount)) * 100, 0)
 
         Select Case FormMain.ActiveCompressionLevel
             Case 0
                 Utils.SetStatusMessage($"Word Cnt: {selectedFilesWordCount}")
             Case 1
                 Utils.SetStatusMessage($"Word Cnt: {selectedFilesWordCount}, Compr. Word Cnt: {consolidatedTextWordCount}, Compression: {compressionRate:F2}%" &
-                                       $" [Char Cnt: {originalTextCharCount}, Compr. Char Cnt: {fullTextBuilderCharCount}, Compression: {compressionRateByChar:F2}%]")
+                                       $" [Char Cnt: {originalTextCharCount}, Compr. Char Cnt: {fullTextCharCount}, Compression: {compressionRateByChar:F2}%]")
             Case 2
                 Utils.SetStatusMessage($"Char Cnt: {originalTextCharCount}, " &
-                                       $"Compr. Char Cnt: {fullTextBuilderCharCount}, " &
+                                       $"Compr. Char Cnt: {fullTextCharCount}, " &
                                        $"Compression: {compressionRateByChar:F2}%")
         End Select
 
@@ -342,16 +342,16 @@ Public Class MainHelperPromptGenerator
         Dim directoryMap As New Dictionary(Of String, Boolean)
 
         For Each kvp In allPaths
-            Dim pParts As List(Of String) = kvp.Value
+            Dim pathParts As List(Of String) = kvp.Value
 
             ' Paths with no part at this depth have nothing to draw here.
-            If pParts.Count <= depth Then Continue For
+            If pathParts.Count <= depth Then Continue For
 
             ' Only entries whose first depth parts match parentPath, ignoring case, belong
             ' under this parent.
             Dim currentPath = If(depth > 0,
                                  String.Join(Path.DirectorySeparatorChar,
-                                             pParts.Take(depth)),
+                                             pathParts.Take(depth)),
                                  "")
             If Not String.Equals(currentPath,
                                  parentPath,
@@ -359,7 +359,7 @@ Public Class MainHelperPromptGenerator
                 Continue For
             End If
 
-            Dim directoryName = pParts(depth)
+            Dim directoryName = pathParts(depth)
 
             If Not directoryMap.ContainsKey(directoryName) Then
                 Dim directoryFullPath =

@@ -56,11 +56,11 @@ Public Class MainHelperQuickLoadManager
 
                 ' Check if this folder is excepted in IncludeAll mode
                 If _mainForm.currentInclusionMode = "IncludeAll" Then
-                    For Each kvp In _mainForm.includeAllExceptionList
-                        If kvp.StartsWith("folder:") Then
+                    For Each rule In _mainForm.includeAllExceptionList
+                        If rule.StartsWith("folder:") Then
                             ' Strips the 7-character "folder:" prefix, e.g. "folder:src\gen"
                             ' becomes "src\gen".
-                            Dim exceptedPath As String = kvp.Substring(7)
+                            Dim exceptedPath As String = rule.Substring(7)
                             ' The trailing backslash keeps "src\gen" from also excluding
                             ' "src\generated". The folder itself and all its descendants match.
                             If relativeFolderPath = exceptedPath OrElse relativeFolderPath.StartsWith(exceptedPath & "\") Then
@@ -150,8 +150,8 @@ Public Class MainHelperQuickLoadManager
         Dim node As New TreeNode(displayName)
         If data.IsDirectory Then
             node.Tag = New DirectoryInfo(data.FullPath)
-            node.ImageIndex = 0
-            node.SelectedImageIndex = 0
+            node.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
+            node.SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
         Else
             node.Tag = New FileInfo(data.FullPath)
             Dim iconIndex = FormMain.iconManager.GetIconIndexForFile(data.FullPath)
@@ -189,10 +189,9 @@ Public Class MainHelperQuickLoadManager
     ''' <param name="projectFolder"></param>
     ''' <param name="cachedRootData"></param>
     Private Sub SyncTreeWithFileSystem(projectFolder As String, cachedRootData As SerializableTreeNode)
-        Dim rootPath As String = projectFolder
 
         ' 1) Build the current "live" tree (on BG thread)
-        Dim liveTree As FileSystemNode = BuildFileSystemTree_Background(rootPath)
+        Dim liveTree As FileSystemNode = BuildFileSystemTree_Background(projectFolder)
 
         ' 2) Compare the live tree to the cached tree
         Dim diffs As New List(Of TreeUpdateAction)
@@ -307,8 +306,8 @@ Public Class MainHelperQuickLoadManager
                 Dim newUiNode = New TreeNode(newText)
                 If act.IsDirectory Then
                     newUiNode.Tag = New DirectoryInfo(act.FullPath)
-                    newUiNode.ImageIndex = 0
-                    newUiNode.SelectedImageIndex = 0
+                    newUiNode.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
+                    newUiNode.SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
                 Else
                     newUiNode.Tag = New FileInfo(act.FullPath)
                     Dim iconIndex = FormMain.iconManager.GetIconIndexForFile(act.FullPath)

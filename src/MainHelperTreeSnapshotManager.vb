@@ -71,8 +71,7 @@ Public Class MainHelperTreeSnapshotManager
             ofd.InitialDirectory = pathToUse
 
             If ofd.ShowDialog() = DialogResult.OK Then
-                Dim filePath As String = ofd.FileName
-                Dim loadResult = LoadTreeSelectionFromXML(filePath)
+                Dim loadResult = LoadTreeSelectionFromXML(ofd.FileName)
 
                 DisplayLoadResultMessage(loadResult)
             End If
@@ -150,8 +149,7 @@ Public Class MainHelperTreeSnapshotManager
         End If
 
         ' Add the tree view root to the root element
-        Dim treeRootPath As String = _form.GetProjectRootPath()
-        root.Add(New XElement("TreeRoot", treeRootPath))
+        root.Add(New XElement("TreeRoot", _form.GetProjectRootPath()))
 
         ' Loop through the TreeView to add checked nodes as children of the root element
         For Each node As TreeNode In _form.GetAllNodes(_form.TreeView1.Nodes)

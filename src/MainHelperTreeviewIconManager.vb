@@ -341,7 +341,7 @@ Public Class MainHelperTreeViewIconManager
         ' Clear the icon cache and image list
         _iconCache.Clear()
         ' Assuming the folder icon is at index 0 and should remain unchanged
-        _imageList.Images(0) = CreateFolderIcon()
+        _imageList.Images(FOLDER_ICON_INDEX) = CreateFolderIcon()
     End Sub
 
     Private Shared Function ToGreyscale(c As Color) As Color
