@@ -46,8 +46,8 @@ Partial Public Class FormMain
 
         End If
     End Sub
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Initialize the helper classes. This should be one of the first things you do in Form1_Load.
+    Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Initialize the helper classes. This should be one of the first things you do in FormMain_Load.
         _projectTreeManager = New MainHelperProjectTreeManager(Me) ' Pass a reference to the form
         _promptGenerator = New MainHelperPromptGenerator(Me)        ' Pass a reference to the form
         quickLoadManager = New MainHelperQuickLoadManager(Me)
@@ -73,16 +73,16 @@ Partial Public Class FormMain
 
         'This makes the "Paste Plain Text Only" option work
         txtPrompt.PastePlainTextOnly = True
-        ' The same VK_PAUSE side is given to the icon manager, so the icons it creates match the
+        ' The same 19-pixel side is given to the icon manager, so the icons it creates match the
         ' list's image size.
-        FileTypeIcons.ImageSize = New Size(VK_PAUSE, VK_PAUSE)
+        FileTypeIcons.ImageSize = New Size(19, 19)
         TreeView1.ItemHeight = 22
-        iconManager = New MainHelperTreeViewIconManager(FileTypeIcons, VK_PAUSE, VK_PAUSE)
+        iconManager = New MainHelperTreeViewIconManager(FileTypeIcons, 19, 19)
         ' A placeholder is added so index 0 exists before it is replaced with the folder icon. The
         ' folder icon sits at index 0, the default file icon at index 1, and the filter icon is
         ' looked up by key rather than by a fixed index.
-        FileTypeIcons.Images.Add(New Bitmap(VK_PAUSE, VK_PAUSE))
-        FileTypeIcons.Images(0) = iconManager.CreateFolderIcon()
+        FileTypeIcons.Images.Add(New Bitmap(19, 19))
+        FileTypeIcons.Images(MainHelperTreeViewIconManager.FOLDER_ICON_INDEX) = iconManager.CreateFolderIcon()
 
         Using defaultFileIconBitmap As Bitmap = iconManager.CreateDefaultFileIcon()
             FileTypeIcons.Images.Add(defaultFileIconBitmap)
@@ -103,7 +103,7 @@ Partial Public Class FormMain
 
         ConfigureCustomTitleBar(Me, pnlTitleBar, lblTitle, closeButton, maximizeButton, minimizeButton, picAppIcon)
 
-        ' 1. Set AppIcon in the top bar
+        ' Set AppIcon in the top bar
         If Me.Icon IsNot Nothing Then
             Dim toolbarIcon As Bitmap = My.Resources.PromptFusion_Icon
             picAppIcon.Image = New Bitmap(toolbarIcon, 24, 24) ' Resize as needed
@@ -140,9 +140,9 @@ Partial Public Class FormMain
             My.Settings.IncludeSeparatorLines = True   ' include "___"
             My.Settings.IncludePathInHeader = False
             My.Settings.UseRelativePath = False
-            My.Settings.PrePromptHistoryCount = MIN_TXTCONSOLIDATEDPROMPT_HEIGHT
+            My.Settings.PrePromptHistoryCount = 100
             My.Settings.EnableTrayShortcut = True
-            My.Settings.HotkeyModifier = 2  ' Ctrl
+            My.Settings.HotkeyModifier = MOD_CONTROL
             My.Settings.HotkeyValue = VK_SNAPSHOT  ' PrintScreen key
             ' Under Mono, Save stores a setting not yet read as empty, which would lose these defaults.
             My.Settings.ExternalEditorArgs = "%1"
@@ -154,10 +154,10 @@ Partial Public Class FormMain
         End If
 
         ' Validate settings
-        If My.Settings.PrePromptHistoryCount < MIN_TXTPROMPT_HEIGHT Then
-            ' Any stored count below MIN_TXTPROMPT_HEIGHT is replaced with the same default used
+        If My.Settings.PrePromptHistoryCount < 50 Then
+            ' Any stored count below 50 is replaced with the same default used
             ' on first run.
-            My.Settings.PrePromptHistoryCount = MIN_TXTCONSOLIDATEDPROMPT_HEIGHT
+            My.Settings.PrePromptHistoryCount = 100
             My.Settings.Save()
         End If
 
@@ -196,25 +196,24 @@ Partial Public Class FormMain
         NotifyIcon1.Text = "PromptFusion v1.1"
         NotifyIcon1.Visible = True
 
-        ' 3. Initialize the suggestions ListBox with new Styles
+        ' Initialize the suggestions ListBox
         lstSuggestions = New ListBox With {
             .Name = "lstSuggestions",
             .Visible = False,
             .Location = New Point(txtPrompt.Left, txtPrompt.Bottom),
             .Width = txtPrompt.Width,
-            .Height = MIN_TXTCONSOLIDATEDPROMPT_HEIGHT,
+            .Height = 100,
             .DrawMode = DrawMode.OwnerDrawFixed
         }
 
-        ' Wire up the handlers for MEL
+        ' Wire up the handlers for the suggestions list
         AddHandler lstSuggestions.DrawItem, AddressOf LstSuggestions_DrawItem
         AddHandler lstSuggestions.MouseMove, AddressOf Suggestions_KeepAlive
         AddHandler lstSuggestions.MouseEnter, AddressOf Suggestions_KeepAlive
         AddHandler lstSuggestions.MouseWheel, AddressOf Suggestions_KeepAlive
         AddHandler lstSuggestions.KeyDown, AddressOf Suggestions_KeepAlive
 
-        Dim newSize As Single = txtPrompt.Font.Size
-        ApplyCustomFontToControl(lstSuggestions, 1, newSize, FontStyle.Regular)
+        ApplyCustomFontToControl(lstSuggestions, 1, txtPrompt.Font.Size, FontStyle.Regular)
 
         txtPrompt.Parent.Controls.Add(lstSuggestions)
 
@@ -518,7 +517,7 @@ Partial Public Class FormMain
                 CustomMessageBox.ShowMessage("ProjectSettings.pfpx not found. Cannot add project.",
                                      "Error",
                                      True,
-                                     SUGGESTIONS_IDLE_MS,
+                                     5000,
                                      CustomMessageBox.MessageType.ErrorMessage)
                 Return
             End If
@@ -614,7 +613,7 @@ Partial Public Class FormMain
                 $"An error occurred while adding the project: {ex.Message}",
                 "Error",
                 True,
-                SUGGESTIONS_IDLE_MS,
+                5000,
                 CustomMessageBox.MessageType.ErrorMessage)
         Finally
             ' This also runs on the early Returns above, so the wait cursor is never left showing.

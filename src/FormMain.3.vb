@@ -139,7 +139,7 @@ Partial Public Class FormMain
     Private Sub txtPrompt_MouseUp(sender As Object, e As MouseEventArgs) Handles txtPrompt.MouseUp
         ' Right clicks are skipped, so opening a context menu does not move the list.
         If lstSuggestions.Visible AndAlso e.Button <> MouseButtons.Right Then
-            ' Use BeginInvoke so the selection has updated before we read CaretIndex
+            ' Use BeginInvoke so the selection has updated before we read SelectionStart
             BeginInvoke(New Action(AddressOf PositionSuggestionsNearCaret))
         End If
     End Sub
@@ -291,7 +291,7 @@ Partial Public Class FormMain
         MyBase.WndProc(m)
         ' &H312 is WM_HOTKEY. The id 1 must match the id passed to UnregisterHotKey in
         ' FormClosing.
-        If m.Msg = &H312 AndAlso m.WParam.ToInt32() = 1 Then
+        If m.Msg = &H312 AndAlso m.WParam.ToInt32() = HOTKEY_ID Then
             ' Handle the hotkey event
             RestoreFromTray()
         End If
@@ -332,8 +332,7 @@ Partial Public Class FormMain
 
         'Save last used Prompt for Project
         If My.Settings.RememberPromptSpecificToProject AndAlso cmbProjectType.SelectedItem IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(txtPrompt.Text) Then
-            Dim projectName As String = cmbProjectType.SelectedItem.ToString()
-            SaveProjectSpecificPrompt(projectName)
+            SaveProjectSpecificPrompt(cmbProjectType.SelectedItem.ToString())
         End If
 
         ' If user is closing and the setting is enabled
@@ -344,7 +343,7 @@ Partial Public Class FormMain
 
         ' Cleanup global hot key
         If Not e.Cancel Then
-            UnregisterHotKey(Me.Handle, 1)
+            UnregisterHotKey(Me.Handle, HOTKEY_ID)
             NotifyIcon1.Visible = False ' Hide the tray icon
         End If
     End Sub
@@ -583,7 +582,7 @@ Partial Public Class FormMain
                 txtPrompt.Text = String.Empty
             End If
         End If
-        'This is disabling text coloring when sorting. Since there is no change in FileInfo.ModifiedTime
+        'This is disabling text coloring when sorting. Since there is no change in FileInfo.LastWriteTime
         If cmbProjectType.SelectedItem IsNot Nothing And Not boolSortPressed Then
             blinkTimer.Start() ' Start blinking as soon as a new project combo item is selected
         End If

@@ -18,7 +18,7 @@ Partial Public Class FormMain
                 CustomMessageBox.ShowMessage($"Please select an item from the Project tree or type in the Pre-prompt.",
                                      "Error",
                                      True,
-                                     SUGGESTIONS_IDLE_MS,
+                                     5000,
                                      CustomMessageBox.MessageType.ErrorMessage)
                 Me.Cursor = Cursors.Default
                 Exit Sub
@@ -41,7 +41,7 @@ Partial Public Class FormMain
             CustomMessageBox.ShowMessage($"Please select an item from the Project tree and type in the Pre-prompt.",
                                          "Error",
                                          True,
-                                         SUGGESTIONS_IDLE_MS,
+                                         5000,
                                          CustomMessageBox.MessageType.ErrorMessage)
             Exit Sub
         End If
@@ -71,7 +71,7 @@ Partial Public Class FormMain
         End If
 
         Dim totalCharacterCount = 0
-        Dim prevTemporaryWordCount = 0
+        Dim preCompWordCount = 0
 
         'Collect the file content
         For Each node As TreeNode In GetAllNodes(TreeView1.Nodes)
@@ -149,8 +149,8 @@ Partial Public Class FormMain
         Dim promptContent = SBbulkText.ToString()
 
         'Pre-compression
-        Dim preCompCharCount As Integer = txtPrompt.Text.Length + promptContent.ToString.Length
-        prevTemporaryWordCount = CountWords(False, promptContent) + CountWords(False, txtPrompt.Text)
+        Dim preCompCharCount As Integer = txtPrompt.Text.Length + promptContent.Length
+        preCompWordCount = CountWords(False, promptContent) + CountWords(False, txtPrompt.Text)
 
         'The combined text is prepared for potential compression
         Dim combinedText As String = txtPrompt.Text & vbCrLf & vbCrLf & promptContent
@@ -231,7 +231,7 @@ Partial Public Class FormMain
 
         Dim postCompWordCount = CountWords(False, combinedText)
         'Word Count Compression rate
-        Dim WordcntCompressionRatio As Double = (1 - postCompWordCount / prevTemporaryWordCount) * 100
+        Dim WordcntCompressionRatio As Double = (1 - postCompWordCount / preCompWordCount) * 100
         'Char Count Compression rate
         Dim charCntCompressionRatio As Double = (1 - postCompCharCount / preCompCharCount) * 100
 
@@ -239,10 +239,10 @@ Partial Public Class FormMain
 
             Case 0
                 Utils.SetStatusMessage(
-                 $"Word Cnt: {prevTemporaryWordCount}")
+                 $"Word Cnt: {preCompWordCount}")
             Case 1 'Light
                 Utils.SetStatusMessage(
-                $"Word Cnt: {prevTemporaryWordCount}, Compr. Word Cnt: {postCompWordCount}, Compression: {WordcntCompressionRatio:F2}%" &
+                $"Word Cnt: {preCompWordCount}, Compr. Word Cnt: {postCompWordCount}, Compression: {WordcntCompressionRatio:F2}%" &
                 $" [Char Cnt: {preCompCharCount}, Compr. Char Cnt: {postCompCharCount}, Compression: {charCntCompressionRatio:F2}%]")
             Case 2 'Medium
                 Utils.SetStatusMessage(
@@ -505,8 +505,7 @@ Partial Public Class FormMain
 
             Dim lastCheckedItemElement = projectNode.Elements("LastCheckedItem").FirstOrDefault()
             If lastCheckedItemElement IsNot Nothing Then
-                Dim storedRelativePath = lastCheckedItemElement.Value
-                Return storedRelativePath
+                Return lastCheckedItemElement.Value
             End If
         Catch ex As Exception
         End Try
@@ -514,7 +513,7 @@ Partial Public Class FormMain
         Return String.Empty
     End Function
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles btnRemovefromPrePrompt.Click
+    Private Sub btnRemovefromPrePrompt_Click(sender As Object, e As EventArgs) Handles btnRemovefromPrePrompt.Click
         txtPrompt.Clear()
 
     End Sub
@@ -530,7 +529,7 @@ Partial Public Class FormMain
             CustomMessageBox.ShowMessage($"The stored project path is invalid or does not exist. Please set a valid project folder via the Project settings.",
                                          "Error",
                                          True,
-                                         SUGGESTIONS_IDLE_MS,
+                                         5000,
                                          CustomMessageBox.MessageType.ErrorMessage)
             Exit Sub
 
@@ -612,8 +611,8 @@ Partial Public Class FormMain
             If Not isFolderExcluded Then
                 Dim subNode As New TreeNode(subDirectory.Name)
                 subNode.Tag = subDirectory
-                subNode.ImageIndex = 0
-                subNode.SelectedImageIndex = 0
+                subNode.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
+                subNode.SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
 
                 ' Recursively call the GetDirectories and GetFiles functions for the subdirectory
                 Dim subNodeContainsFile = GetFiles(subDirectory, subNode)
@@ -654,12 +653,11 @@ Partial Public Class FormMain
             ' Create a new child node with the file's display name
             Dim subNode As TreeNode = node.Nodes.Add(fileName)
             subNode.Tag = fileItem
-            ' Holds an icon index, not a file count.
-            Dim fileCount As Integer = iconManager.GetIconIndexForFile(fileItem.FullName)
+            Dim iconIndex As Integer = iconManager.GetIconIndexForFile(fileItem.FullName)
 
             ' Set the icon index for the node
-            subNode.ImageIndex = fileCount
-            subNode.SelectedImageIndex = fileCount
+            subNode.ImageIndex = iconIndex
+            subNode.SelectedImageIndex = iconIndex
             containsFile = True
         Next
 
@@ -704,7 +702,7 @@ Partial Public Class FormMain
         Return allNodes
     End Function
 
-    Private Sub Form1_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub FormMain_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         If isFormInitialized Then
 
             'Also bake-in the placement of the Label3 decoration.
@@ -759,12 +757,12 @@ Partial Public Class FormMain
            Not Me.Visible Then Return
 
         ' Compute in client coordinates relative to the form
-        Dim pnlLeft As Integer = SplitContainer1.Left + SplitContainer1.SplitterDistance + SplitContainer1.SplitterWidth + 8
-        Dim buttonRight As Integer = btnSelectProject.Right + 10
+        Dim pnlLeft As Integer = SplitContainer1.Left + SplitContainer1.SplitterDistance + SplitContainer1.SplitterWidth + LABEL3_X_PADDING_FROM_PANEL2_EFFECTIVE_LEFT
+        Dim buttonRight As Integer = btnSelectProject.Right + LABEL3_X_MIN_PADDING_FROM_BTNSELECTPROJECT_RIGHT
         Dim baseLeft As Integer = Math.Max(pnlLeft, buttonRight)
 
         ' Clamp within visible client width
-        Dim maxLeft As Integer = ClientSize.Width - Label3.Width - 10
+        Dim maxLeft As Integer = ClientSize.Width - Label3.Width - LABEL3_X_MARGIN_FROM_FORM_RIGHT_EDGE
         If baseLeft > maxLeft Then baseLeft = maxLeft
         If baseLeft < 0 Then baseLeft = 0
 
@@ -914,7 +912,7 @@ Partial Public Class FormMain
             If TypeOf node.Tag Is FileInfo Then
                 node.ImageIndex = iconManager.GetIconIndexForFile(DirectCast(node.Tag, FileInfo).FullName)
             Else
-                node.ImageIndex = 0
+                node.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
             End If
             node.SelectedImageIndex = node.ImageIndex
         Next

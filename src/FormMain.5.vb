@@ -370,21 +370,15 @@ Partial Public Class FormMain
 
     Private Sub ClearAllHighlightsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearAllHighlightsToolStripMenuItem.Click
 
-        ' Get the root node of the tree
-        Dim rootNode As TreeNodeCollection = TreeView1.Nodes
-
         ' Clear highlighted items recursively starting from the root node
-        ClearHighlightedItems(rootNode)
+        ClearHighlightedItems(TreeView1.Nodes)
 
     End Sub
 
     Private Sub HighlightSelectedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HighlightSelectedItemsToolStripMenuItem.Click
 
-        ' Get the root node of the tree
-        Dim root = TreeView1.Nodes
-
         ' Highlight checked items recursively starting from the root node
-        HighlightCheckedItems(root)
+        HighlightCheckedItems(TreeView1.Nodes)
 
     End Sub
 
@@ -449,10 +443,10 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem6.Click
-        Dim FormManagePromptShortcuts As New FormManagePromptShortcuts()
-        AddHandler FormManagePromptShortcuts.ShortcutsUpdated, AddressOf OnShortcutsUpdated
-        FormManagePromptShortcuts.ShowDialog()
-        FormManagePromptShortcuts.Dispose()
+        Dim shortcutsForm As New FormManagePromptShortcuts()
+        AddHandler shortcutsForm.ShortcutsUpdated, AddressOf OnShortcutsUpdated
+        shortcutsForm.ShowDialog()
+        shortcutsForm.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
@@ -759,8 +753,7 @@ Partial Public Class FormMain
             Try
                 Process.Start("rundll32.exe", $"shell32.dll,OpenAs_RunDLL {fileInfo.FullName}")
             Catch ex As Exception
-                ' The error message is shown for SUGGESTIONS_IDLE_MS, which is 5000 ms.
-                CustomMessageBox.ShowMessage($"Error opening 'Open With' dialog for '{fileInfo.Name}': {ex.Message}", "Open With Error", True, SUGGESTIONS_IDLE_MS, CustomMessageBox.MessageType.ErrorMessage)
+                CustomMessageBox.ShowMessage($"Error opening 'Open With' dialog for '{fileInfo.Name}': {ex.Message}", "Open With Error", True, 5000, CustomMessageBox.MessageType.ErrorMessage)
             End Try
         End If
 

@@ -270,9 +270,9 @@ Partial Public Class FormMain
         Try
             ' Load the project definitions XML document.
             Dim xmlPath As String = Path.Combine(Utils.GetPath(Utils.PathType.Settings), "ProjectSettings.pfpx")
-            Dim pullUpXmlDocument As XDocument
+            Dim xmlDoc As XDocument
             Using reader As XmlReader = XmlReader.Create(xmlPath, New XmlReaderSettings With {.DtdProcessing = DtdProcessing.Prohibit, .XmlResolver = Nothing})
-                pullUpXmlDocument = XDocument.Load(reader)
+                xmlDoc = XDocument.Load(reader)
             End Using
             ' Find the matching ProjectType node based on the ComboBox.
             Dim typeName = cmbProjectType.SelectedItem?.ToString()
@@ -281,7 +281,7 @@ Partial Public Class FormMain
             If typeName Is Nothing Then Return
             ' Only a ProjectSettings root in no namespace is searched. A ProjectType without a
             ' name attribute never matches.
-            Dim projectTypeElem = pullUpXmlDocument.Elements(XName.Get("ProjectSettings", "")).
+            Dim projectTypeElem = xmlDoc.Elements(XName.Get("ProjectSettings", "")).
                                   Elements(XName.Get("ProjectType", "")).FirstOrDefault(
                                       Function(elem) elem.@name = typeName)
             If projectTypeElem Is Nothing Then Exit Sub
@@ -299,7 +299,7 @@ Partial Public Class FormMain
             inclusionElem.Add(CreateExceptionXml("IncludeAllExceptions", includeAllExceptionList))
             inclusionElem.Add(CreateExceptionXml("ExcludeAllExceptions", excludeAllExceptionList))
             ' Save the updated XML document.
-            pullUpXmlDocument.Save(xmlPath)
+            xmlDoc.Save(xmlPath)
         Catch ex As Exception
             CustomMessageBox.ShowMessage($"Error updating exclusions: {ex.Message}", "Error", True, 5000, CustomMessageBox.MessageType.ErrorMessage)
         End Try
@@ -431,8 +431,8 @@ Partial Public Class FormMain
         For Each subDir As DirectoryInfo In dirInfo.GetDirectories()
             Dim dirNode As New TreeNode(subDir.Name) With {
                 .Tag = subDir,
-                .ImageIndex = 0,
-                .SelectedImageIndex = 0
+                .ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX,
+                .SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
             }
             PopulateNode(dirNode, subDir)
             node.Nodes.Add(dirNode)
@@ -537,15 +537,15 @@ Partial Public Class FormMain
         If Not quickEditor.IsDisposed Then quickEditor.Show()
     End Sub
 
-    Private Sub ToolStripMenuItem12_Click(sender As Object, e As EventArgs)
+    Private Sub ShowWordCountToggle_Click(sender As Object, e As EventArgs)
         Dim showWordCountToggle As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         ' Saved immediately, so the choice survives a restart without another save.
         My.Settings.IncludeWordCountInTreeView = showWordCountToggle.Checked
         My.Settings.Save()
     End Sub
 
-    Private Sub ToolStripMenuItem12_Click_1(sender As Object, e As EventArgs) Handles ToolStripMenuItem12.Click
-        ' Load most recent snapshot (renamed to "Restore Checks from selected last snapshot")
+    Private Sub ToolStripMenuItem12_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem12.Click
+        ' Load most recent snapshot
         _snapshotManager.HandleLoadMostRecentSnapshot()
     End Sub
 
@@ -561,8 +561,7 @@ Partial Public Class FormMain
         Utils.SetStatusMessage("Identifying debug files. Please wait...")
 
         ' Extract potential file names from the prompt text.
-        Dim promptText As String = txtPrompt.Text
-        Dim extractedFileNames As List(Of String) = ExtractFileNames(promptText)
+        Dim extractedFileNames As List(Of String) = ExtractFileNames(txtPrompt.Text)
         Dim baseFolder As String = GetProjectBaseFolder()
         Dim foundFiles As New List(Of String)()
 
@@ -651,8 +650,8 @@ Partial Public Class FormMain
                 Dim fullDirPath As String = Path.Combine(baseFolder, String.Join(Path.DirectorySeparatorChar, pathParts.Take(i + 1)))
                 foundNode = New TreeNode(dirName)
                 foundNode.Tag = New DirectoryInfo(fullDirPath)
-                foundNode.ImageIndex = 0
-                foundNode.SelectedImageIndex = 0
+                foundNode.ImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
+                foundNode.SelectedImageIndex = MainHelperTreeViewIconManager.FOLDER_ICON_INDEX
                 currentNode.Nodes.Add(foundNode)
             End If
 

@@ -29,13 +29,11 @@ Partial Public Class FormMain
 
     Private Sub mnuGenerateProjectScaffolding_Click(sender As Object, e As EventArgs) Handles mnuGenerateProjectScaffolding.Click
         If cmbProjectType.SelectedItem Is Nothing OrElse String.IsNullOrWhiteSpace(InitialPath) Then
-            CustomMessageBox.ShowMessage("Please load a project before proceeding with the Application Wizard.", "Project Not Loaded", True, SUGGESTIONS_IDLE_MS, MessageType.Warning)
+            CustomMessageBox.ShowMessage("Please load a project before proceeding with the Application Wizard.", "Project Not Loaded", True, 5000, MessageType.Warning)
             Exit Sub
         End If
 
-        Dim basePath As String = InitialPath
-
-        Using addProjectForm As New FormAddProject(basePath, True)
+        Using addProjectForm As New FormAddProject(InitialPath, True)
             If addProjectForm.ShowDialog(Me) = DialogResult.OK Then
                 Dim finalProjectName As String
                 Dim finalProjectPath As String
@@ -166,7 +164,7 @@ Partial Public Class FormMain
             ' Hotkey id 1 is released for this window's handle. It sits inside Try so the base
             ' Dispose still runs in Finally. Application.Exit under Mono closes (and so disposes)
             ' each form before disposing it again, when Me.Handle would throw.
-            If IsHandleCreated Then UnregisterHotKey(Me.Handle, 1)
+            If IsHandleCreated Then UnregisterHotKey(Me.Handle, HOTKEY_ID)
         Finally
             MyBase.Dispose(disposing)
         End Try

@@ -39,7 +39,7 @@ Partial Public Class FormMain
         ' The stroke is centred on the rectangle's edge, so the rectangle is inset by half the pen
         ' width to keep the whole 4-pixel line inside the client area. For a 100x50 panel it
         ' becomes (2, 2, 96, 46).
-        Using pen As New Pen(Color.Red, 4) ' Increased border thickness to 4
+        Using pen As New Pen(Color.Red, 4)
 
             ' Adjust the rectangle to fit within the borders of the rectanglePanel
             Dim rect As New Rectangle(

@@ -89,7 +89,7 @@ Partial Public Class FormMain
 
 
 #Region "Form Layout Constants"
-    ' --- New Layout Constants ---
+    ' --- Layout Constants ---
     Private Const LABEL3_X_PADDING_FROM_PANEL2_EFFECTIVE_LEFT As Integer = 8 ' Padding from effective left of Panel2 for Label3
     Private Const LABEL3_X_MIN_PADDING_FROM_BTNSELECTPROJECT_RIGHT As Integer = 10 ' Min padding if Label3 must be right of button
     Private Const LABEL3_X_MARGIN_FROM_FORM_RIGHT_EDGE As Integer = 10 ' Margin from form's right edge for Label3 if button is pushed far right
@@ -146,7 +146,7 @@ Partial Public Class FormMain
         End If
     End Sub
 
-#End Region '8.1.0.7 New option in menu to turn off the hotkey
+#End Region
 
 #Region "Tree Filter"
     Private Sub ClearTreeFilter()
@@ -297,7 +297,7 @@ Partial Public Class FormMain
     Private currentHistoryIndex As Integer = 0  ' Index to keep track of current terminology
     Private toolTip As New ToolTip()
     Private isFormInitialized As Boolean = False
-#End Region 'New Form Layout
+#End Region
 
     Private lblTreeViewMessage As System.Windows.Forms.Label
     Private promptShortcutsDict As New Dictionary(Of Integer, String)()
