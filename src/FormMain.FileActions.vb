@@ -658,10 +658,8 @@ Partial Public Class FormMain
             currentNode = foundNode
         Next
 
-        ' The file's own folder is loaded too; a node that loading brought in is used as it is.
+        ' The file's own folder is loaded too, so the new node does not sit beside its placeholder.
         _projectTreeManager.LoadFolder(currentNode)
-        Dim loadedNode As TreeNode = _snapshotManager.FindNodeByTag(currentNode.Nodes, filePath)
-        If loadedNode IsNot Nothing Then Return loadedNode
 
         ' For the final part, create the file node.
         Dim fileName As String = Path.GetFileName(filePath)
@@ -673,6 +671,7 @@ Partial Public Class FormMain
         fileNode.ImageIndex = iconIndex
         fileNode.SelectedImageIndex = iconIndex
 
+        ' No duplicate check here. The caller adds a node only when FindNodeByTag found none.
         currentNode.Nodes.Add(fileNode)
         Return fileNode
     End Function
